@@ -1,0 +1,12 @@
+''' <summary>
+''' VerifyConnectedBalance catches this and returns 0 without showing a dialog.
+''' </summary>
+Public Class CancelExeption
+
+	Inherits System.Exception
+
+	Public Sub New()
+		MyBase.New("Abort by user.")
+	End Sub
+
+End Class
