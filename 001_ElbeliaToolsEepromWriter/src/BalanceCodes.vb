@@ -39,6 +39,16 @@ Partial Public Class BID
   Private seriesNumber As String
 
   ''' <summary>
+  ''' Builds the bid from its four lines: codes, name, software code and serial number
+  ''' </summary>
+  Public Sub New(ByVal codes_line As String, ByVal name As String, ByVal software As String, ByVal series_number As String)
+    balance_codes = New BalanceCodes(codes_line)
+    balance_name = name
+    software_code = software
+    seriesNumber = series_number
+  End Sub
+
+  ''' <summary>
   ''' contains the device codes
   ''' </summary>
   Public ReadOnly Property DeviceCodes() As BalanceCodes

@@ -218,6 +218,22 @@ Public Class EEWriter
 
 
 	''' <summary>
+	''' Port settings of TRANSFERn on the port in use: 1 = 460800, 2 = 57600, 3 = 19200 baud, each
+	''' 8 data bits, no parity, one stop bit, no handshake. Any other mode gives False.
+	''' </summary>
+	Private Function GetTransferModeToSettings(ByVal mode As Integer, ByRef settings As TInterfaceSetting) As Boolean
+		Dim baud As Integer
+		Select Case mode
+			Case 1 : baud = 460800
+			Case 2 : baud = 57600
+			Case 3 : baud = 19200
+			Case Else : Return False
+		End Select
+		settings = New TInterfaceSetting(Me.port.Port, baud, 8, Ports.Parity.None, Ports.StopBits.One, Ports.Handshake.None)
+		Return True
+	End Function
+
+	''' <summary>
 	''' Order matters: TRANSFER0 goes out at the current rate before the local port drops back to
 	''' stored_port_settings. The device and the port must change rate together, or later traffic is
 	''' garbled. This runs from Finally even when InitDevice failed.

@@ -208,7 +208,7 @@ Public Class Eeprom
     End If
     ' The reply carries the data followed by a 2-character checksum. Only the data part is
     ' compared, so the checksum is not checked here.
-    answer = Left(answer, line.Length)
+    answer = Strings.Left(answer, line.Length)
     Dim result As Boolean = line.Equals(answer)
     Return result
   End Function
@@ -279,7 +279,7 @@ Public Class Eeprom
   Private Function AddToEepromData(ByRef data As EepromData, ByVal dataString As String) As Boolean
     Dim csum As String
     ' The last two characters are the checksum and everything before them is data.
-    Dim data_str As String = Left(dataString, dataString.Length - 2)
+    Dim data_str As String = Strings.Left(dataString, dataString.Length - 2)
     'in case of broken returnstring to next parsing queue
     csum = Mid(dataString, dataString.Length - 1, 2)
     Return data.QueueDataLine(data_str, csum)

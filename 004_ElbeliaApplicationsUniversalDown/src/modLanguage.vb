@@ -36,16 +36,8 @@ Public Structure TLanguageVersion
 End Structure
 
 Module modLanguage
-    Private Const VERSION_CELL As String = "A4"
-    Private Const REVISION_CELL As String = "B4"
-    Private Const LANGUAGE_HEADER_START As String = "C6"
-    Private Const LANGUAGE_HEADER_END As String = "G6"
-    Private Const LANGUAGE_START_ROW As Integer = 7
-    Private Const LANGUAGE_START_COLUMN As String = "A"
-    Private Const LANGUAGE_END_COLUNM As String = "G"
 
     Private Const LANGUAGE_POISTIONSTART As String = "A7"
-    Private Const EMPTYREAD_FOR_FILEEND As Integer = 4
 
     Public Const MAX_STRING_SIZE As Integer = 40
     Public Const MAX_LANGUAGE As Integer = 5

@@ -41,4 +41,14 @@ Namespace My
             End Set
         End Property
     End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
+    Friend Module MySettingsProperty
+
+        Friend ReadOnly Property Settings() As Global.Elbelia.Tools.EepromWriter.My.MySettings
+            Get
+                Return Global.Elbelia.Tools.EepromWriter.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
