@@ -364,7 +364,7 @@ Public Class frmInterface
     port.ReadTimeout = PORT_READTIMEOUT
     port.WriteTimeout = PORT_WRITETIMEOUT
     port.Encoding = PORT_ENCODING
-    port.ParityReplace = &H0
+    If Type.GetType("Mono.Runtime") Is Nothing Then port.ParityReplace = &H0 ' Mono does not implement ParityReplace
     port.DtrEnable = True
 
     startSettings.AssignToSerialport(port)

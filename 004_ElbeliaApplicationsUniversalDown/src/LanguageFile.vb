@@ -13,6 +13,15 @@ Public Class LanguageFile
 	Private languageVersion As TLanguageVersion
 	Public ds_Language As DataSet
 
+	''' <summary>
+	''' The file's info and version; its data only when load is True.
+	''' </summary>
+	Public Sub New(ByVal path As String, ByVal load As Boolean)
+		info = New FileInfo(path)
+		languageVersion = New TLanguageVersion(GetVersion(path))
+		If load Then LoadLanguageData()
+	End Sub
+
 	Public ReadOnly Property Path As String
 		Get
 			Return info.FullName

@@ -145,11 +145,11 @@ Partial Public Class frmUniversalDownload
         CheckBox_ProcessorWeb.Enabled = False
 
         ' Options Visible
-        DropDownPanel_SlideInModul.Visible = selectedDevice.HaveOption(TDeviceOptions.SLIDEIN)
-        DropDownPanel_Draftshield.Visible = selectedDevice.HaveOption(TDeviceOptions.DRAFTSHIELD)
-        DropDownPanel_Language.Visible = selectedDevice.HaveOption(TDeviceOptions.LANGUAGE)
-        DropDownPanel_DryerUnit.Visible = selectedDevice.HaveOption(TDeviceOptions.DRYERUNIT)
-        DropDownPanel_Loadcell.Visible = selectedDevice.HaveOption(TDeviceOptions.LOADCELL)
+        DropDownPanel_SlideInModul.Visible = selectedDevice.isOptionAvailable(TDeviceOptions.SLIDEIN)
+        DropDownPanel_Draftshield.Visible = selectedDevice.isOptionAvailable(TDeviceOptions.DRAFTSHIELD)
+        DropDownPanel_Language.Visible = selectedDevice.isOptionAvailable(TDeviceOptions.LANGUAGE)
+        DropDownPanel_DryerUnit.Visible = selectedDevice.isOptionAvailable(TDeviceOptions.DRYERUNIT)
+        DropDownPanel_Loadcell.Visible = selectedDevice.isOptionAvailable(TDeviceOptions.LOADCELL)
     End Sub
 
     Private Sub Button_DownloadPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_DownloadPrev.Click
@@ -573,7 +573,7 @@ Partial Public Class frmUniversalDownload
 
 #Region "--- Form Events ---"
 
-    Private Sub frmUniversalDownload_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmUniversalDownload_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         My.Application.ChangeCulture("en-us")
         frmProperties.Init_Settings()
         ' invisible Items
@@ -599,7 +599,7 @@ Partial Public Class frmUniversalDownload
             SetModeService(True)
         End If
     End Sub
-    Private Sub frmUniversalDownload_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmUniversalDownload_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' remove all Workinprogress GUIs
         frmWorkInProgress_Close()
 

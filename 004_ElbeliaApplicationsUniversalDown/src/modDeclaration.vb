@@ -91,6 +91,51 @@ Public Module modDeclaration
         HEATINGUNIT
     End Enum
 
+    Public Enum ElbeliaDeviceTyp
+        XB
+        LX_LS
+        ES
+        EP
+        EM120
+        XM50
+        XM60
+        XM66
+        XM120
+        XR
+        XT
+        IBK_ITK_ISK
+        Smartbox
+        Advanced
+    End Enum
+
+    Public Enum T490InternTyp
+        IBK
+        ISK
+        ITK
+    End Enum
+
+    ''' <summary>
+    ''' What modSerialport_WaitResponce returns.
+    ''' </summary>
+    Public Enum TReturnValue
+        RT_Timeout = 0
+        RT_OK = 1
+        RT_Wrong = 2
+    End Enum
+
+    Public Enum TSerialCommandResponce
+        OK = 1
+    End Enum
+
+    ''' <summary>
+    ''' Modes of modSerialport_SetTransfer: Command restores the stored setting, Transfer is
+    ''' TRANSFER2 (57600 baud).
+    ''' </summary>
+    Public Enum TTransferMode
+        Command = 0
+        Transfer = 2
+    End Enum
+
     Public Enum TProcessor
         Processor_V850
         Processor_51

@@ -6,6 +6,7 @@ Public Module modLogging
         With My.Application.Log.DefaultFileLogWriter
             .Location = Microsoft.VisualBasic.Logging.LogFileLocation.Custom
             .CustomLocation = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "/Logs"
+            IO.Directory.CreateDirectory(.CustomLocation)
             .BaseFileName = basename
             .AutoFlush = True
             .Append = True

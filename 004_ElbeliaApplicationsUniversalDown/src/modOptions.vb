@@ -1,4 +1,4 @@
-Module modOptions
+Public Module modOptions
     ' 00000001 slidein 0001
     ' 00000010 draftshield 0002
     Private Const SLIDEIN_ON_MASK As Integer = 1

@@ -89,7 +89,7 @@ Public Module modSerialport
         port.Encoding = PORT_ENCODING
         ' A ParityReplace of 0 turns replacement off, so bytes with parity errors pass through
         ' unchanged.
-        port.ParityReplace = 0
+        If Type.GetType("Mono.Runtime") Is Nothing Then port.ParityReplace = 0 ' Mono does not implement ParityReplace
         port.DtrEnable = True
         settings.AssignToSerialport(port)
     End Sub
@@ -654,7 +654,7 @@ Public Module modSerialport
                             ' Only a reply that starts with "STATE " counts as an instrument. The
                             ' loops stop on it, so sp keeps the baud rate and parity that worked
                             ' and portSettings reports them.
-                            deviceFound = Left(answer, 6).Equals("STATE ")
+                            deviceFound = Strings.Left(answer, 6).Equals("STATE ")
                         End If
                     Catch ex As Exception
                     Finally

@@ -6,7 +6,12 @@ Module modTools
     Private checkFileOk_Function As modDeclaration.ValidateFilename_Callback = Nothing
     Private ReadOnly dummyFileOkFunction As modDeclaration.ValidateFilename_Callback = AddressOf DummyCheckFileName
 
-    Public Declare Function GetTickCount Lib "kernel32" () As Integer
+    ''' <summary>
+    ''' Milliseconds since the system started, as kernel32's GetTickCount gives them.
+    ''' </summary>
+    Public Function GetTickCount() As Integer
+        Return Environment.TickCount
+    End Function
     Public Function modTools_OpenFileDialog(ByRef initDirectory As String, ByVal extentionFilter As String,
                                             Optional ByVal FileOk_Callback As modDeclaration.ValidateFilename_Callback = Nothing) As String
         Dim dialogFileName As String = String.Empty
