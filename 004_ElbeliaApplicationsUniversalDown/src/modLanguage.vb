@@ -238,7 +238,7 @@ Module modLanguage
                 Case &H80 To &HAF
                     res += ChrW((AscW(c) - &H80 + &H410))
                 Case &HE0 To &HEF
-                    res += ChrW((AscW(c) - &H80 + &H440))
+                    res += ChrW((AscW(c) - &HE0 + &H440))
             End Select
         Next
         Convert_FromRuski = res
