@@ -21,6 +21,17 @@ Namespace My
             End If
         End Sub
 
+        ''' <summary>
+        ''' Mono writes a setting that still holds its default value as empty text, so every value
+        ''' is assigned once before saving and is written as it is.
+        ''' </summary>
+        Public Overrides Sub Save()
+            For Each setting As Global.System.Configuration.SettingsProperty In Properties
+                Me(setting.Name) = Me(setting.Name)
+            Next
+            MyBase.Save()
+        End Sub
+
         Public Shared ReadOnly Property [Default]() As MySettings
             Get
                 If Not addedHandler Then
