@@ -414,7 +414,7 @@ Public Class frmInterface
       Try
         Dim data As String = String.Empty
         ' The port may be closed here, so reading waits until it is open.
-        If port.IsOpen Then data = port.ReadExisting()
+        If port.IsOpen AndAlso port.BytesToRead > 0 Then data = port.ReadExisting() ' Mono's ReadExisting waits and throws when no byte is there
         If (data IsNot String.Empty) Then dataReceived_callback.Invoke(data)
         System.Threading.Thread.Sleep(10)
       Catch ex As Exception

@@ -122,7 +122,7 @@ Partial Public Class frmUniversalDownload
     Public Sub SelectFiles_UpdateView()
         ' lastSelectedDevice is stored when the file tab is left. Choosing a different device
         ' discards every file chosen for the previous one.
-        If lastSelectedDevice.Equals(selectedDevice.ToString) = False Then
+        If lastSelectedDevice <> selectedDevice.ToString Then
             'New Device
             'did we select another device, then the listview is not up to date
             MainDevice_ClearFile()

@@ -390,7 +390,7 @@ Public Module modSerialport
                 Application.DoEvents()
                 If cancelCurrentAction Then Exit Function
                 ' datacollection
-                data = sp.ReadExisting()
+                data = If(sp.BytesToRead > 0, sp.ReadExisting(), String.Empty) ' Mono's ReadExisting waits and throws when no byte is there
                 If data.Length > 0 Then
                     responce = responce & data
                     ' Chr(17) is DC1 (XON). It is stripped so flow-control bytes from the
@@ -420,7 +420,7 @@ Public Module modSerialport
     Public Function modSerialport_ReadAllBytes() As String
         modSerialport_ReadAllBytes = String.Empty
         If Not modSerialport_isOpen Then Exit Function
-        modSerialport_ReadAllBytes = sp.ReadExisting()
+        modSerialport_ReadAllBytes = If(sp.BytesToRead > 0, sp.ReadExisting(), String.Empty) ' Mono's ReadExisting waits and throws when no byte is there
     End Function
 
     '########################################################################
@@ -445,7 +445,7 @@ Public Module modSerialport
             If cancelCurrentAction Then Exit Do
 
             ' ReadExisting needs an open port, and this function does not open one.
-            data = sp.ReadExisting()
+            data = If(sp.BytesToRead > 0, sp.ReadExisting(), String.Empty) ' Mono's ReadExisting waits and throws when no byte is there
             modSerialport_ReadToETX = modSerialport_ReadToETX & data
 
         Loop While data.IndexOf(Chr(3)) < 0 AndAlso (port.BytesToWrite > 0 Or GetTickCount() < timout_ms)

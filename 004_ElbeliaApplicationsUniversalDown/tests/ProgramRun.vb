@@ -52,7 +52,8 @@ Public Module ProgramRun
             Sub()
                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                     If f.Modal AndAlso f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                        texts.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & f.Text)
+                        Dim message = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                        texts.Add(f.Text & ": " & If(message Is Nothing, "", CStr(message.GetValue(f))))
                         Dim answer As DialogResult = DialogResult.OK
                         Dim offered = f.Controls.OfType(Of Button).Select(Function(b) b.DialogResult).ToList()
                         For Each a As DialogResult In answers

@@ -317,7 +317,7 @@ namespace Elbelia.Tools.SerialWrapper
                 try
                 {
                     // Read until new line.
-                    line = _serialport.ReadTo(Environment.NewLine);
+                    line = _serialport.ReadTo("\r\n"); // the device ends its lines with CR LF, which Environment.NewLine is only on Windows
                 }
                 catch (TimeoutException)
                 {

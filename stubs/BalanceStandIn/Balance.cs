@@ -1,0 +1,155 @@
+// Stand-in for a balance (a device, not here): sits on the far end of a pty pair and answers, line
+// by line with CR LF, the commands the suite sends, from the state given on its command line and
+// what it has received since. See Usage below.
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Text;
+
+namespace BalanceStandIn
+{
+    public class Balance
+    {
+        const string Usage = "BalanceStandIn --port PTY [--codes \"1 250 12345 0 40 00\"] [--name NAME] [--software CODE] [--serial NR]\n" +
+            "  [--options draftshield,slidein,dryer,language] [--draftshield CODE] [--slidein CODE] [--dryer CODE]\n" +
+            "  [--smartbox CODE] [--no-balance] [--cid TEXT] [--bid1|--bid2|--bid3 TEXT] [--state HEX]\n" +
+            "  [--eeprom-software CODE] [--register NAME=HEX10] [--language-version 3.07] [--languages A,B,,,]";
+
+        static readonly Encoding Latin = Encoding.GetEncoding(1252);
+        readonly Dictionary<string, string> settings = new Dictionary<string, string>();
+        readonly HashSet<string> options = new HashSet<string>();
+        readonly Dictionary<string, string> registers = new Dictionary<string, string>();
+        public readonly byte[] Eeprom = new byte[1024];
+        public readonly string[] Languages = new string[5];
+        public readonly List<string> Received = new List<string>();
+        string selectedRegister;
+        bool ackMode, eepromUnlocked;
+        public int TransferMode;
+        Stream output;
+
+        public Balance(string[] args)
+        {
+            for (int i = 0; i + 1 < args.Length || (i < args.Length && args[i] == "--no-balance"); i += 2)
+            {
+                if (args[i] == "--no-balance") { settings["no-balance"] = "1"; i--; continue; }
+                string key = args[i].TrimStart('-'), value = args[i + 1];
+                if (key == "register") { var kv = value.Split('='); registers[kv[0]] = kv[1]; }
+                else settings[key] = value;
+            }
+            foreach (var o in Get("options", "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries)) options.Add(o);
+            var names = Get("languages", "").Split(',');
+            for (int i = 0; i < Languages.Length; i++) Languages[i] = i < names.Length ? names[i] : "";
+            var code = Encoding.ASCII.GetBytes(Get("eeprom-software", Get("software", "")).PadRight(8).Substring(0, 8));
+            Array.Copy(code, 0, Eeprom, 0x3F0, 8);
+        }
+
+        string Get(string key, string fallback) { string v; return settings.TryGetValue(key, out v) ? v : fallback; }
+        bool Has(string key) { return settings.ContainsKey(key); }
+        string[] BidLines { get { return new[] { Get("codes", "1 250 12345 0 40 00"), Get("name", "BALANCE"), Get("software", "A00-0107-03"), Get("serial", "990011") }; } }
+
+        void Send(string text) { var b = Latin.GetBytes(text); output.Write(b, 0, b.Length); output.Flush(); }
+        void Lines(params string[] lines) { Send(string.Concat(lines.Select(l => l + "\r\n"))); }
+
+        /// <summary>Answers one received line.</summary>
+        public void Handle(string line)
+        {
+            Received.Add(line);
+            Console.Error.WriteLine("< " + line);
+            string cmd = line.Trim();
+            if (cmd.Length == 0) return;
+            bool balance = !Has("no-balance");
+            bool known = true;
+            if (cmd == "BID") { if (balance) Lines(BidLines); else known = false; }
+            else if (cmd == "#BID")
+            {
+                if (Has("smartbox")) Lines("SMARTBOX", "SW: " + Get("smartbox", ""), "SN: 1");
+                else if (balance) Lines(BidLines.Select(l => "#" + l).ToArray());
+            }
+            else if (cmd == "CID")
+            {
+                if (Has("cid")) Lines(Get("cid", ""));
+                else if (!balance && Has("smartbox")) Lines(Get("smartbox", ""));
+                else known = false;
+            }
+            else if (cmd.Length == 4 && cmd.StartsWith("BID") && char.IsDigit(cmd[3]))
+            {
+                int n = cmd[3] - '0';
+                if (Has("bid" + n)) Lines(Get("bid" + n, ""));
+                else if (n >= 1 && n <= 3) Lines(BidLines[n - 1]);
+            }
+            else if (cmd == "STATE") Lines("STATE " + Get("state", "02"));
+            else if (cmd == "SISTATE") Lines("SI-STATE " + (options.Contains("slidein") ? 1 : 0));
+            else if (cmd == "SIID") { if (options.Contains("slidein")) Lines("SIID", Get("slidein", "A51-0102")); }
+            else if (cmd == "DSSTATE") Lines("DS-STATE " + (options.Contains("draftshield") ? 2 : 0));
+            else if (cmd == "DSID") { if (options.Contains("draftshield")) Lines("DSID", Get("draftshield", "A60-0101")); }
+            else if (cmd == "^BID") { if (options.Contains("dryer")) Lines("DRYER UNIT", "1", Get("dryer", "C10-0101")); }
+            else if (cmd == "LNGVERSION") { if (options.Contains("language")) Lines("LNGVERSION " + Get("language-version", "3.07") + " a"); }
+            else if (cmd == "LNGINFO")
+            {
+                if (options.Contains("language"))
+                    Lines(new[] { "LNGINFO" }.Concat(Languages.Select((l, i) => (i + 1) + " " + (l == "" ? "-" : l))).ToArray());
+            }
+            else if (cmd.StartsWith("READE") || cmd.StartsWith("READDR")) ReadEeprom(Convert.ToInt32(cmd.Substring(cmd.StartsWith("READE") ? 5 : 6), 16));
+            else if (cmd == "WEEPW") eepromUnlocked = true;
+            else if (cmd.StartsWith("WRITEE") && eepromUnlocked) WriteEeprom(cmd);
+            else if (cmd.StartsWith("TRANSFER")) TransferMode = int.Parse(cmd.Substring(8));
+            else if (cmd == "ACK1") { ackMode = true; Send("\x06"); return; }
+            else if (cmd == "ACK0") ackMode = false;
+            else if (cmd.StartsWith("SPM") || cmd == "FN") { }
+            else if (cmd == "P0")
+            {
+                string value;
+                if (selectedRegister != null && registers.TryGetValue(selectedRegister, out value))
+                    Lines("0000" + new string(value.Select(h => (char)('@' + Convert.ToInt32(h.ToString(), 16))).ToArray()));
+                else Lines("      0.000 g");
+                selectedRegister = null;
+            }
+            else if (cmd.Contains("=") && registers.ContainsKey(cmd.Split('=')[0])) registers[cmd.Split('=')[0]] = cmd.Split('=')[1];
+            else if (registers.ContainsKey(cmd)) selectedRegister = cmd;
+            else if (cmd.StartsWith("LNGCLEARALL")) { for (int i = 0; i < 5; i++) Languages[i] = ""; }
+            else if (cmd.StartsWith("LNGCLEAR")) Languages[int.Parse(cmd.Substring(8))] = "";
+            else known = false;
+            if (ackMode) Send(known ? "\x06" : "\x15");
+        }
+
+        void ReadEeprom(int address)
+        {
+            int count = Math.Min(64, Eeprom.Length - address);
+            var data = Eeprom.Skip(address).Take(count).ToArray();
+            Lines(string.Concat(data.Select(b => b.ToString("X2"))) + (data.Sum(b => b) & 0xFF).ToString("X2"));
+        }
+
+        void WriteEeprom(string cmd)
+        {
+            int address = Convert.ToInt32(cmd.Substring(6, 5), 16);
+            string hex = cmd.Substring(12);
+            for (int i = 0; i + 1 < hex.Length && address + i / 2 < Eeprom.Length; i += 2)
+                Eeprom[address + i / 2] = Convert.ToByte(hex.Substring(i, 2), 16);
+        }
+
+        /// <summary>Reads the port until it closes, answering each line.</summary>
+        public void Run(Stream input, Stream output)
+        {
+            this.output = output;
+            var line = new StringBuilder();
+            int b;
+            while ((b = input.ReadByte()) >= 0)
+            {
+                if (b == '\r' || b == '\n') { Handle(line.ToString()); line.Clear(); }
+                else line.Append((char)b);
+            }
+        }
+
+        public static int Main(string[] args)
+        {
+            var balance = new Balance(args);
+            string port = balance.Get("port", null);
+            if (port == null) { Console.Error.WriteLine(Usage); return 2; }
+            using (var input = new FileStream(port, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1))
+            using (var output = new FileStream(port, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1))
+                balance.Run(input, output);
+            return 0;
+        }
+    }
+}
