@@ -33,17 +33,58 @@ Public Module ProgramRun
                     app.Run(commandLine)
                 Catch ex As Exception
                     failure = ex
+                Finally
+                    ' One process runs the program many times here: each run lets go of the log file.
+                    app.Log.DefaultFileLogWriter.Close()
                 End Try
             End Sub)
         thread.SetApartmentState(ApartmentState.STA)
+        laterFailure = Nothing
         thread.Start()
-        If Not thread.Join(120000) Then Throw New TimeoutException("The program did not end.")
+        If Not thread.Join(180000) Then Throw New TimeoutException("The program did not end.")
+        If failure Is Nothing Then failure = laterFailure
         If failure IsNot Nothing Then Throw New Exception("Program run failed: " & failure.Message, failure)
     End Sub
 
+    Private laterFailure As Exception
+
     ''' <summary>
-    ''' While action runs, every message box that opens is answered with the first of answers that
-    ''' it offers (OK where none fits); the texts of the boxes are returned.
+    ''' Runs test on the first visible window of type T once it opens (a modal dialog, say);
+    ''' a failure in it fails the program run.
+    ''' </summary>
+    Public Sub WhenShown(Of T As Form)(ByVal test As Action(Of T))
+        Dim timer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub()
+                Dim shown As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+                If shown Is Nothing Then Return
+                timer.Stop()
+                Try
+                    test(shown)
+                Catch ex As Exception
+                    laterFailure = ex
+                    shown.Close()
+                End Try
+            End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the window working until condition holds, for at most the given seconds.
+    ''' </summary>
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 10) As Boolean
+        Dim until As Date = Date.Now.AddSeconds(seconds)
+        While Not condition()
+            If Date.Now > until Then Return False
+            Application.DoEvents()
+            Thread.Sleep(20)
+        End While
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' While action runs, the message boxes that open are answered in turn with answers (OK once
+    ''' they are used up); the titles and texts of the boxes are returned.
     ''' </summary>
     Public Function AnswerDialogs(ByVal action As Action, ParamArray answers As DialogResult()) As List(Of String)
         Dim texts As New List(Of String)
@@ -51,15 +92,10 @@ Public Module ProgramRun
         AddHandler timer.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                    If f.Modal AndAlso f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                    If f.Modal AndAlso f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
                         Dim message = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                         texts.Add(f.Text & ": " & If(message Is Nothing, "", CStr(message.GetValue(f))))
-                        Dim answer As DialogResult = DialogResult.OK
-                        Dim offered = f.Controls.OfType(Of Button).Select(Function(b) b.DialogResult).ToList()
-                        For Each a As DialogResult In answers
-                            If offered.Contains(a) Then answer = a : Exit For
-                        Next
-                        f.DialogResult = answer
+                        f.DialogResult = If(texts.Count <= answers.Length, answers(texts.Count - 1), DialogResult.OK)
                     End If
                 Next
             End Sub

@@ -11,7 +11,7 @@ namespace BalanceStandIn
 {
     public class Balance
     {
-        const string Usage = "BalanceStandIn --port PTY [--codes \"1 250 12345 0 40 00\"] [--name NAME] [--software CODE] [--serial NR]\n" +
+        const string Usage = "BalanceStandIn --link /dev/ttyUSB0 [--codes \"1 250 12345 0 40 00\"] [--name NAME] [--software CODE] [--serial NR]\n" +
             "  [--options draftshield,slidein,dryer,language] [--draftshield CODE] [--slidein CODE] [--dryer CODE]\n" +
             "  [--smartbox CODE] [--no-balance] [--cid TEXT] [--bid1|--bid2|--bid3 TEXT] [--state HEX]\n" +
             "  [--eeprom-software CODE] [--register NAME=HEX10] [--language-version 3.07] [--languages A,B,,,]";
@@ -26,7 +26,7 @@ namespace BalanceStandIn
         string selectedRegister;
         bool ackMode, eepromUnlocked;
         public int TransferMode;
-        Stream output;
+        Pty output;
 
         public Balance(string[] args)
         {
@@ -48,7 +48,7 @@ namespace BalanceStandIn
         bool Has(string key) { return settings.ContainsKey(key); }
         string[] BidLines { get { return new[] { Get("codes", "1 250 12345 0 40 00"), Get("name", "BALANCE"), Get("software", "A00-0107-03"), Get("serial", "990011") }; } }
 
-        void Send(string text) { var b = Latin.GetBytes(text); output.Write(b, 0, b.Length); output.Flush(); }
+        void Send(string text) { output.Write(Latin.GetBytes(text)); }
         void Lines(params string[] lines) { Send(string.Concat(lines.Select(l => l + "\r\n"))); }
 
         /// <summary>Answers one received line.</summary>
@@ -128,13 +128,13 @@ namespace BalanceStandIn
                 Eeprom[address + i / 2] = Convert.ToByte(hex.Substring(i, 2), 16);
         }
 
-        /// <summary>Reads the port until it closes, answering each line.</summary>
-        public void Run(Stream input, Stream output)
+        /// <summary>Reads the program's bytes and answers each line.</summary>
+        public void Run(Pty pty)
         {
-            this.output = output;
+            output = pty;
             var line = new StringBuilder();
             int b;
-            while ((b = input.ReadByte()) >= 0)
+            while ((b = pty.ReadByte()) >= 0)
             {
                 if (b == '\r' || b == '\n') { Handle(line.ToString()); line.Clear(); }
                 else line.Append((char)b);
@@ -144,11 +144,10 @@ namespace BalanceStandIn
         public static int Main(string[] args)
         {
             var balance = new Balance(args);
-            string port = balance.Get("port", null);
-            if (port == null) { Console.Error.WriteLine(Usage); return 2; }
-            using (var input = new FileStream(port, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1))
-            using (var output = new FileStream(port, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1))
-                balance.Run(input, output);
+            string link = balance.Get("link", null);
+            if (link == null) { Console.Error.WriteLine(Usage); return 2; }
+            using (var pty = new Pty(link))
+                balance.Run(pty);
             return 0;
         }
     }

@@ -2,7 +2,8 @@
  * pseudo-terminal (the balance stand-in's pty pair). Mono treats only EINVAL from the modem-line
  * ioctls as "no modem lines"; Linux answers ENOTTY on a pty, so those calls are answered with
  * success here. A pty also ignores data bits and parity, and Mono refuses a port that does not
- * report back what was set, so the line settings last set are reported as they were set.
+ * report back what was set, so the line settings last set are reported as they were set; and
+ * what a pty has passed on is not taken back by a discarded output buffer.
  * Build: gcc -shared -fPIC -o libptyshim.so ptyshim.c -ldl */
 #define _GNU_SOURCE
 #include <dlfcn.h>
@@ -84,4 +85,21 @@ int close(int fd)
     if (fd >= 0 && fd < MAX_FD)
         has_cflag[fd] = 0;
     return real_close(fd);
+}
+
+/* Bytes a pty has passed on are on the line already, as they would be on a real port, so
+ * discarding the output buffer leaves them to the far end. */
+int tcflush(int fd, int queue)
+{
+    static int (*real_tcflush)(int, int);
+
+    if (!real_tcflush)
+        real_tcflush = (int (*)(int, int))dlsym(RTLD_NEXT, "tcflush");
+    if (ttyname(fd) && strncmp(ttyname(fd), "/dev/pts/", 9) == 0) {
+        if (queue == TCOFLUSH)
+            return 0;
+        if (queue == TCIOFLUSH)
+            queue = TCIFLUSH;
+    }
+    return real_tcflush(fd, queue);
 }
