@@ -12,4 +12,4 @@ trap 'kill $balance 2>/dev/null' EXIT
 cd "$program"
 display=""
 [ -n "${DISPLAY:-}" ] || display="xvfb-run -a"
-MONO_IOMAP=all LD_PRELOAD=$here/bin/libptyshim.so $display mono UniversalDownload.exe "$@"
+MONO_IOMAP=all $display env LD_PRELOAD=$here/bin/libptyshim.so mono UniversalDownload.exe "$@"
