@@ -226,7 +226,7 @@ Partial Public Class frmUniversalDownload
     ''' on an empty Queue throws InvalidOperationException, so check Count first. No New is shown
     ''' here, so the field is Nothing until assigned.
     ''' </summary>
-    Private taskListCollection As Queue(Of modDeclaration.TTaskListItem)
+    Private taskListCollection As New Queue(Of modDeclaration.TTaskListItem)
     Private seletedFont As Font
     ''' <summary>
     ''' TToolMode is a type nested in this same class, qualified here as

@@ -14,7 +14,8 @@ namespace BalanceStandIn
         const string Usage = "BalanceStandIn --link /dev/ttyUSB0 [--codes \"1 250 12345 0 40 00\"] [--name NAME] [--software CODE] [--serial NR]\n" +
             "  [--options draftshield,slidein,dryer,language] [--draftshield CODE] [--slidein CODE] [--dryer CODE]\n" +
             "  [--smartbox CODE] [--no-balance] [--cid TEXT] [--bid1|--bid2|--bid3 TEXT] [--state HEX]\n" +
-            "  [--eeprom-software CODE] [--register NAME=HEX10] [--language-version 3.07] [--languages A,B,,,]";
+            "  [--eeprom-software CODE] [--register NAME=HEX10] [--language-version 3.07] [--languages A,B,,,]\n" +
+            "  [--store DIR]   (images the program downloads are written there as NAME.bin)";
 
         static readonly Encoding Latin = Encoding.GetEncoding(1252);
         readonly Dictionary<string, string> settings = new Dictionary<string, string>();
@@ -24,7 +25,10 @@ namespace BalanceStandIn
         public readonly string[] Languages = new string[5];
         public readonly List<string> Received = new List<string>();
         string selectedRegister;
-        bool ackMode, eepromUnlocked;
+        bool ackMode, eepromUnlocked, downloadMode, loadcell, smartboxFlash;
+        string imageName;
+        long imageSize;
+        readonly List<byte> image = new List<byte>();
         public int TransferMode;
         Pty output;
 
@@ -92,6 +96,17 @@ namespace BalanceStandIn
             }
             else if (cmd.StartsWith("READE") || cmd.StartsWith("READDR")) ReadEeprom(Convert.ToInt32(cmd.Substring(cmd.StartsWith("READE") ? 5 : 6), 16));
             else if (cmd == "WEEPW") eepromUnlocked = true;
+            else if (cmd == "DOWNLOAD") downloadMode = eepromUnlocked;
+            else if (cmd == "BT1" || cmd == "BT0") loadcell = cmd == "BT1";
+            else if (cmd.StartsWith("WFADDR 0 ") && downloadMode)
+            {
+                StartImage(loadcell ? "loadcell" : "flash51", Convert.ToInt64(cmd.Substring(9), 16));
+                Lines("WRITE OK");
+            }
+            else if (cmd == "#FLASH_P") smartboxFlash = Has("smartbox");
+            else if (cmd.StartsWith("F_SIZE 0") && smartboxFlash) Lines("P");
+            else if (cmd == "PROG_OK" && smartboxFlash) StartImage("smartbox", -1);
+            else if (cmd == "N" || cmd == "OFF" || cmd == "ON") { }
             else if (cmd.StartsWith("WRITEE") && eepromUnlocked) WriteEeprom(cmd);
             else if (cmd.StartsWith("TRANSFER")) TransferMode = int.Parse(cmd.Substring(8));
             else if (cmd == "ACK1") { ackMode = true; Send("\x06"); return; }
@@ -108,9 +123,22 @@ namespace BalanceStandIn
             else if (cmd.Contains("=") && registers.ContainsKey(cmd.Split('=')[0])) registers[cmd.Split('=')[0]] = cmd.Split('=')[1];
             else if (registers.ContainsKey(cmd)) selectedRegister = cmd;
             else if (cmd.StartsWith("LNGCLEARALL")) { for (int i = 0; i < 5; i++) Languages[i] = ""; }
+            else if (cmd.StartsWith("LNGWRITE"))
+            {
+                // LNGWRITEn entry text: entry 0 is the version, entry 1 the language name.
+                var parts = cmd.Substring(8).Split(new[] { ' ' }, 3);
+                if (parts[1] == "1") Languages[int.Parse(parts[0])] = parts.Length > 2 ? parts[2].Trim() : "";
+            }
             else if (cmd.StartsWith("LNGCLEAR")) Languages[int.Parse(cmd.Substring(8))] = "";
             else known = false;
             if (ackMode) Send(known ? "\x06" : "\x15");
+        }
+
+        void StartImage(string name, long size)
+        {
+            imageName = name;
+            imageSize = size;
+            downloadMode = smartboxFlash = false;
         }
 
         void ReadEeprom(int address)
@@ -128,17 +156,39 @@ namespace BalanceStandIn
                 Eeprom[address + i / 2] = Convert.ToByte(hex.Substring(i, 2), 16);
         }
 
-        /// <summary>Reads the program's bytes and answers each line.</summary>
+        /// <summary>Reads the program's bytes and answers each line, or takes them as an image.</summary>
         public void Run(Pty pty)
         {
             output = pty;
             var line = new StringBuilder();
-            int b;
-            while ((b = pty.ReadByte()) >= 0)
+            bool afterCR = false;
+            while (true)
             {
+                if (imageName != null)
+                {
+                    // An image of known size ends with its last byte, else when the line is quiet.
+                    int r = pty.ReadByte(imageSize < 0 ? 500 : -1);
+                    if (r == '\n' && afterCR && image.Count == 0) { afterCR = false; continue; }
+                    if (r >= 0) image.Add((byte)r);
+                    if (r < 0 || image.Count == imageSize) ImageReceived();
+                    continue;
+                }
+                int b = pty.ReadByte();
+                if (b == '\n' && afterCR) { afterCR = false; continue; }
+                afterCR = b == '\r';
                 if (b == '\r' || b == '\n') { Handle(line.ToString()); line.Clear(); }
                 else line.Append((char)b);
             }
+        }
+
+        /// <summary>Stores an image the program sent and answers with its checksum.</summary>
+        void ImageReceived()
+        {
+            if (Has("store")) File.WriteAllBytes(Path.Combine(Get("store", ""), imageName + ".bin"), image.ToArray());
+            Console.Error.WriteLine("image " + imageName + " " + image.Count);
+            Lines("CHK " + (image.Sum(b => b) & 0xFFFF).ToString("X4"));
+            imageName = null;
+            image.Clear();
         }
 
         public static int Main(string[] args)

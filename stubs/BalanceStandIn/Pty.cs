@@ -42,16 +42,21 @@ namespace BalanceStandIn
             return poll(fds, 1, timeout) > 0 ? fds[0].revents : (short)0;
         }
 
-        /// <summary>The next byte from the program; waits while its end is closed.</summary>
-        public int ReadByte()
+        /// <summary>
+        /// The next byte from the program, waiting while its end is closed; -1 when none came in
+        /// quietMs (when quietMs is not negative).
+        /// </summary>
+        public int ReadByte(int quietMs = -1)
         {
             var one = new byte[1];
-            while (true)
+            var until = DateTime.Now.AddMilliseconds(quietMs);
+            while (quietMs < 0 || DateTime.Now < until)
             {
-                short events = Poll(200);
+                short events = Poll(20);
                 if ((events & POLLIN) != 0 && (long)read(master, one, (IntPtr)1) == 1) return one[0];
                 if ((events & POLLHUP) != 0) Thread.Sleep(20);
             }
+            return -1;
         }
 
         /// <summary>Sends to the program, or drops the bytes while its end is closed.</summary>

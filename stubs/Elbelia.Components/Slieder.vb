@@ -18,9 +18,11 @@ Namespace Slieder
     End Class
 
     ''' <summary>
-    ''' Shows one of its panels at a time. A change of tab is announced by panelChanging, which may
-    ''' cancel it, and followed by panelPrepare with the new tab index as sender. The first tab
-    ''' shown, SELECT_DEVICE, is prepared when the control is created.
+    ''' Shows one of its panels at a time: all fill the slider and the selected one lies on top, so
+    ''' the others keep their state (a drop-down panel on a tab not shown still counts as visible).
+    ''' A change of tab is announced by panelChanging, which may cancel it, and followed by
+    ''' panelPrepare with the new tab index as sender. The first tab shown, SELECT_DEVICE, is
+    ''' prepared when the control is created.
     ''' </summary>
     Public Class Slieder
         Inherits UserControl
@@ -68,9 +70,7 @@ Namespace Slieder
 
         Private Sub ShowTab(ByVal index As Integer)
             currentTab = index
-            For i As Integer = 0 To Panels.Length - 1
-                Panels(i).Visible = (i = index)
-            Next
+            Panels(index).BringToFront()
             RaiseEvent panelPrepare(index, New SliederPrepareEventArgs)
         End Sub
 

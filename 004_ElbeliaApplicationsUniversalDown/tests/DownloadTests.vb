@@ -1,0 +1,66 @@
+Imports System.IO
+Imports Elbelia.Applications.UniversalDownload
+Imports Elbelia.Components.Slieder
+Imports Xunit
+
+''' <summary>
+''' The download tab against the balance stand-in, which stores what it receives.
+''' </summary>
+<Collection("program")>
+Public Class DownloadTests
+
+    Private Shared Function NewFolder(ByVal name As String) As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), name)
+        If Directory.Exists(folder) Then Directory.Delete(folder, True)
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    Private Shared Function MakeFile(ByVal folder As String, ByVal name As String, ByVal size As Integer) As String
+        Dim data(size - 1) As Byte
+        Call New Random(size).NextBytes(data)
+        Dim file As String = Path.Combine(folder, name)
+        IO.File.WriteAllBytes(file, data)
+        Return file
+    End Function
+
+    ''' <summary>
+    ''' Device check, file chosen for the panel, download tab, Start; the end dialog is finished.
+    ''' Returns the task's icon (1 good, 0 bad) and the messages shown.
+    ''' </summary>
+    Private Shared Function Download(ByVal main As frmUniversalDownload, ByVal device As ElbeliaDeviceTyp, ByVal field As String, ByVal file As String, ByRef messages As List(Of String)) As Integer
+        main.ListBox_DeviceList.SelectedItem = device
+        AnswerDialogs(Sub() main.Button_Device_Next.PerformClick())
+        Assert.Same(main.Slieder_BalanceTool.collapsablePanel3, main.Slieder_BalanceTool.selectedTab)
+        GetType(frmUniversalDownload).GetField(field, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(main, New BinaryFile(file))
+        main.Slieder_BalanceTool.FadeToTab(Slieder.TTabSelection.DOWNLOAD)
+        Assert.True(main.Button_Download_Start.Enabled)
+        Dim ended As Boolean = False
+        WhenShown(Of frmDialogEnd)(Sub(d)
+                                       ended = True
+                                       d.Button_Finish.PerformClick()
+                                   End Sub)
+        messages = AnswerDialogs(Sub() main.Button_Download_Start.PerformClick())
+        Assert.True(ended)
+        Return main.ListView_DownloadTask.Items(0).ImageIndex
+    End Function
+
+    <Fact>
+    Public Sub ProcessorDownload51SendsTheFileAndTheDeviceChecksumMatches()
+        Dim folder As String = NewFolder("download51")
+        Dim file As String = MakeFile(folder, "N01-0203-02.bin", 1000)
+        Using balance As New BalanceOnPty("--name XB --software N01-0203-01 --store " & folder)
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim messages As List(Of String) = Nothing
+                    Assert.Equal(1, Download(main, ElbeliaDeviceTyp.XB, "processor_Binary", file, messages))
+                    Assert.Empty(messages)
+                End Sub)
+            Assert.True(balance.Got("WFADDR 0 400"))
+        End Using
+        Dim sent As Byte() = IO.File.ReadAllBytes(Path.Combine(folder, "flash51.bin"))
+        Assert.Equal(1024, sent.Length)
+        Assert.Equal(IO.File.ReadAllBytes(file), sent.Take(1000))
+    End Sub
+End Class
