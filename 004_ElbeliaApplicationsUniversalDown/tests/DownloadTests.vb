@@ -63,4 +63,40 @@ Public Class DownloadTests
         Assert.Equal(1024, sent.Length)
         Assert.Equal(IO.File.ReadAllBytes(file), sent.Take(1000))
     End Sub
+
+    <Fact>
+    Public Sub CorruptedTransferIsSeenByTheChecksum()
+        Dim folder As String = NewFolder("download51bad")
+        Dim file As String = MakeFile(folder, "N01-0203-02.bin", 300)
+        Using balance As New BalanceOnPty("--name XB --software N01-0203-01 --corrupt 1")
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim messages As List(Of String) = Nothing
+                    Download(main, ElbeliaDeviceTyp.XB, "processor_Binary", file, messages)
+                    Assert.Contains(messages, Function(m) m.Contains("Wrong checksumme"))
+                End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmartboxDownloadIsPreparedThenSentAsA51Image()
+        Dim folder As String = NewFolder("downloadSmartbox")
+        Dim file As String = MakeFile(folder, "P00-0105-02.bin", 700)
+        Using balance As New BalanceOnPty("--no-balance --smartbox X0X-0105-01 --store " & folder)
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,8,None,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim messages As List(Of String) = Nothing
+                    Assert.Equal(1, Download(main, ElbeliaDeviceTyp.Smartbox, "processor_Binary", file, messages))
+                    Dim valid As Boolean = True
+                    Dim refusal = AnswerDialogs(Sub() valid = New Smartbox("X0X-0105-01").isValidProcessorFile("N01-0203-02.bin"))
+                    Assert.False(valid)
+                    Assert.Contains(refusal, Function(m) m.Contains("not a valid Download File"))
+                End Sub)
+            Assert.True(balance.Got("#FLASH_P"))
+            Assert.True(balance.Got("F_SIZE 01"))
+        End Using
+        Assert.Equal(IO.File.ReadAllBytes(file), IO.File.ReadAllBytes(Path.Combine(folder, "smartbox.bin")).Take(700))
+    End Sub
 End Class

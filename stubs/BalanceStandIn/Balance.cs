@@ -15,7 +15,8 @@ namespace BalanceStandIn
             "  [--options draftshield,slidein,dryer,language] [--draftshield CODE] [--slidein CODE] [--dryer CODE]\n" +
             "  [--smartbox CODE] [--no-balance] [--cid TEXT] [--bid1|--bid2|--bid3 TEXT] [--state HEX]\n" +
             "  [--eeprom-software CODE] [--register NAME=HEX10] [--language-version 3.07] [--languages A,B,,,]\n" +
-            "  [--store DIR]   (images the program downloads are written there as NAME.bin)";
+            "  [--store DIR]   (images the program downloads are written there as NAME.bin)\n" +
+            "  [--corrupt 1]   (the first byte of each image is taken wrongly, as on a bad line)";
 
         static readonly Encoding Latin = Encoding.GetEncoding(1252);
         readonly Dictionary<string, string> settings = new Dictionary<string, string>();
@@ -170,7 +171,7 @@ namespace BalanceStandIn
                     int r = pty.ReadByte(imageSize < 0 ? 500 : -1);
                     if (r == '\n' && afterCR && image.Count == 0) { afterCR = false; continue; }
                     if (r >= 0) image.Add((byte)r);
-                    if (r < 0 || image.Count == imageSize) ImageReceived();
+                    if ((r < 0 && image.Count > 0) || image.Count == imageSize) ImageReceived();
                     continue;
                 }
                 int b = pty.ReadByte();
@@ -184,6 +185,7 @@ namespace BalanceStandIn
         /// <summary>Stores an image the program sent and answers with its checksum.</summary>
         void ImageReceived()
         {
+            if (Has("corrupt") && image.Count > 0) image[0] ^= 1;
             if (Has("store")) File.WriteAllBytes(Path.Combine(Get("store", ""), imageName + ".bin"), image.ToArray());
             Console.Error.WriteLine("image " + imageName + " " + image.Count);
             Lines("CHK " + (image.Sum(b => b) & 0xFFFF).ToString("X4"));
