@@ -80,6 +80,26 @@ Public Class DownloadTests
     End Sub
 
     <Fact>
+    Public Sub C161DownloadSendsBootcodeSizeAndFile()
+        Dim folder As String = NewFolder("download161")
+        Dim file As String = MakeFile(folder, "V00-0101-02.bin", 1500)
+        ' The bootcode lies beside the program; here the program is a test host elsewhere.
+        GetType(frmUniversalDownload).Assembly.GetType("Elbelia.Applications.UniversalDownload.modDownload_C161").GetField("BOOTLOADER_FILEPATH", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Path.Combine(AppContext.BaseDirectory, "Files", "Bootcode.cod"))
+        Using balance As New BalanceOnPty("--name XR --software V00-0101-01 --store " & folder)
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim messages As List(Of String) = Nothing
+                    Assert.Equal(1, Download(main, ElbeliaDeviceTyp.XR, "processor_Binary", file, messages))
+                    Assert.Empty(messages)
+                    Assert.Equal("Download successful.", main.Label_DownloadStatus.Text)
+                End Sub)
+        End Using
+        Assert.Equal(IO.File.ReadAllBytes(file), IO.File.ReadAllBytes(Path.Combine(folder, "flash161.bin")))
+        Assert.Equal(IO.File.ReadAllBytes(Path.Combine(AppContext.BaseDirectory, "Files", "Bootcode.cod")), IO.File.ReadAllBytes(Path.Combine(folder, "bootcode.bin")))
+    End Sub
+
+    <Fact>
     Public Sub SmartboxDownloadIsPreparedThenSentAsA51Image()
         Dim folder As String = NewFolder("downloadSmartbox")
         Dim file As String = MakeFile(folder, "P00-0105-02.bin", 700)

@@ -168,13 +168,22 @@ namespace BalanceStandIn
                 if (imageName != null)
                 {
                     // An image of known size ends with its last byte, else when the line is quiet.
-                    int r = pty.ReadByte(imageSize < 0 ? 500 : -1);
+                    int r = pty.ReadByte(imageSize >= 0 ? -1 : imageName == "bootcode" ? 50 : 500);
                     if (r == '\n' && afterCR && image.Count == 0) { afterCR = false; continue; }
                     if (r >= 0) image.Add((byte)r);
+                    // The C161 bootloader hands shakes after every 64 KiB.
+                    if (imageName == "flash161" && image.Count % 65536 == 0 && image.Count < imageSize) Send("P");
                     if ((r < 0 && image.Count > 0) || image.Count == imageSize) ImageReceived();
                     continue;
                 }
                 int b = pty.ReadByte();
+                if (b == 0)
+                {
+                    // A zero byte wakes the C161 bootloader (after DOWNLOAD), which answers its ID
+                    // and then takes the bootcode.
+                    if (downloadMode) { Send("\u00D5"); StartImage("bootcode", -1); }
+                    continue;
+                }
                 if (b == '\n' && afterCR) { afterCR = false; continue; }
                 afterCR = b == '\r';
                 if (b == '\r' || b == '\n') { Handle(line.ToString()); line.Clear(); }
@@ -185,12 +194,16 @@ namespace BalanceStandIn
         /// <summary>Stores an image the program sent and answers with its checksum.</summary>
         void ImageReceived()
         {
-            if (Has("corrupt") && image.Count > 0) image[0] ^= 1;
-            if (Has("store")) File.WriteAllBytes(Path.Combine(Get("store", ""), imageName + ".bin"), image.ToArray());
-            Console.Error.WriteLine("image " + imageName + " " + image.Count);
-            Lines("CHK " + (image.Sum(b => b) & 0xFFFF).ToString("X4"));
+            string name = imageName;
+            var data = image.ToArray();
             imageName = null;
             image.Clear();
+            Console.Error.WriteLine("image " + name + " " + data.Length);
+            if (name == "size161") { Send("H"); StartImage("flash161", data.Aggregate(0L, (s, b) => s * 256 + b)); return; }
+            if (Has("corrupt") && data.Length > 0 && name != "bootcode") data[0] ^= 1;
+            if (Has("store")) File.WriteAllBytes(Path.Combine(Get("store", ""), name + ".bin"), data);
+            if (name == "bootcode") { Send("S"); StartImage("size161", 4); return; }
+            Lines("CHK " + (data.Sum(b => b) & 0xFFFF).ToString("X4"));
         }
 
         public static int Main(string[] args)
