@@ -80,12 +80,32 @@ Public Class DownloadTests
     End Sub
 
     <Fact>
+    Public Sub V850DownloadSendsCheckedFramesAndFillsTheFlash()
+        Dim folder As String = NewFolder("downloadV850")
+        Dim file As String = MakeFile(folder, "A00-0107-04.bin", 2000)
+        Using balance As New BalanceOnPty("--name ""EP 2200"" --software A00-0107-03 --bootloader v850 --store " & folder)
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim messages As List(Of String) = Nothing
+                    Assert.Equal(1, Download(main, ElbeliaDeviceTyp.EP, "processor_Binary", file, messages))
+                    Assert.Contains(messages, Function(m) m.Contains("Disconnect and reconnect the power plug"))
+                End Sub)
+            Assert.True(balance.Got("SOH 20"))
+        End Using
+        Dim flash As Byte() = IO.File.ReadAllBytes(Path.Combine(folder, "v850.bin"))
+        Assert.Equal(&H40000, flash.Length)
+        Assert.Equal(IO.File.ReadAllBytes(file), flash.Take(2000))
+        Assert.True(flash.Skip(2000).All(Function(b) b = &HFF))
+    End Sub
+
+    <Fact>
     Public Sub C161DownloadSendsBootcodeSizeAndFile()
         Dim folder As String = NewFolder("download161")
         Dim file As String = MakeFile(folder, "V00-0101-02.bin", 1500)
         ' The bootcode lies beside the program; here the program is a test host elsewhere.
         GetType(frmUniversalDownload).Assembly.GetType("Elbelia.Applications.UniversalDownload.modDownload_C161").GetField("BOOTLOADER_FILEPATH", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Path.Combine(AppContext.BaseDirectory, "Files", "Bootcode.cod"))
-        Using balance As New BalanceOnPty("--name XR --software V00-0101-01 --store " & folder)
+        Using balance As New BalanceOnPty("--name XR --software V00-0101-01 --bootloader c161 --store " & folder)
             Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",600,7,Even,One,None"
             RunProgram({},
                 Sub(main)

@@ -16,7 +16,8 @@ namespace BalanceStandIn
             "  [--smartbox CODE] [--no-balance] [--cid TEXT] [--bid1|--bid2|--bid3 TEXT] [--state HEX]\n" +
             "  [--eeprom-software CODE] [--register NAME=HEX10] [--language-version 3.07] [--languages A,B,,,]\n" +
             "  [--store DIR]   (images the program downloads are written there as NAME.bin)\n" +
-            "  [--corrupt 1]   (the first byte of each image is taken wrongly, as on a bad line)";
+            "  [--corrupt 1]   (the first byte of each image is taken wrongly, as on a bad line)\n" +
+            "  [--bootloader c161|v850]   (what DOWNLOAD starts; else the 51 download)";
 
         static readonly Encoding Latin = Encoding.GetEncoding(1252);
         readonly Dictionary<string, string> settings = new Dictionary<string, string>();
@@ -27,7 +28,8 @@ namespace BalanceStandIn
         public readonly List<string> Received = new List<string>();
         string selectedRegister;
         bool ackMode, eepromUnlocked, downloadMode, loadcell, smartboxFlash;
-        string imageName;
+        string imageName, frameImage;
+        readonly List<byte> frameData = new List<byte>();
         long imageSize;
         readonly List<byte> image = new List<byte>();
         public int TransferMode;
@@ -97,7 +99,12 @@ namespace BalanceStandIn
             }
             else if (cmd.StartsWith("READE") || cmd.StartsWith("READDR")) ReadEeprom(Convert.ToInt32(cmd.Substring(cmd.StartsWith("READE") ? 5 : 6), 16));
             else if (cmd == "WEEPW") eepromUnlocked = true;
-            else if (cmd == "DOWNLOAD") downloadMode = eepromUnlocked;
+            else if (cmd == "DOWNLOAD")
+            {
+                downloadMode = eepromUnlocked;
+                if (downloadMode && Get("bootloader", "") == "v850") frameImage = "v850";
+            }
+            else if (cmd.StartsWith("PIDOWNLOAD ") && eepromUnlocked) frameImage = cmd.EndsWith("2") ? "slidein" : "module";
             else if (cmd == "BT1" || cmd == "BT0") loadcell = cmd == "BT1";
             else if (cmd.StartsWith("WFADDR 0 ") && downloadMode)
             {
@@ -133,6 +140,33 @@ namespace BalanceStandIn
             else if (cmd.StartsWith("LNGCLEAR")) Languages[int.Parse(cmd.Substring(8))] = "";
             else known = false;
             if (ackMode) Send(known ? "\x06" : "\x15");
+        }
+
+        /// <summary>
+        /// One frame of the V850/78K bootloader: SOH len cmd data sum ETX (a command) or STX len
+        /// data sum ETB/ETX (data, len 0 = 256). The sum makes len + bytes + sum 0 modulo 256; a
+        /// good frame gets ACK, a bad one a checksum error status.
+        /// </summary>
+        void Frame(Pty pty, int start)
+        {
+            int len = pty.ReadByte(2000);
+            int count = start == 2 && len == 0 ? 256 : len;
+            var body = new byte[Math.Max(count, 0)];
+            for (int i = 0; i < body.Length; i++) body[i] = (byte)pty.ReadByte(2000);
+            int sum = pty.ReadByte(2000), end = pty.ReadByte(2000);
+            bool good = ((len + body.Sum(x => x) + sum) & 0xFF) == 0 && (end == 3 || (start == 2 && end == 0x17))
+                && !(Has("corrupt") && start == 2 && frameData.Count == 0);
+            Console.Error.WriteLine("< " + (start == 1 ? "SOH " + (body.Length > 0 ? body[0].ToString("X2") : "") : "STX " + count));
+            if (start == 1 && good && body.Length > 0 && body[0] == 0x9A) return; // baud rate: changed, not answered
+            if (start == 2 && good) frameData.AddRange(body);
+            byte status = (byte)(good ? 6 : 7);
+            output.Write(new byte[] { 2, 1, status, (byte)(-(1 + status) & 0xFF), 3 });
+            if (start == 2 && end == 3)
+            {
+                if (Has("store")) File.WriteAllBytes(Path.Combine(Get("store", ""), frameImage + ".bin"), frameData.ToArray());
+                frameImage = null;
+                frameData.Clear();
+            }
         }
 
         void StartImage(string name, long size)
@@ -180,10 +214,11 @@ namespace BalanceStandIn
                 if (b == 0)
                 {
                     // A zero byte wakes the C161 bootloader (after DOWNLOAD), which answers its ID
-                    // and then takes the bootcode.
-                    if (downloadMode) { Send("\u00D5"); StartImage("bootcode", -1); }
+                    // and then takes the bootcode; the V850 and 78K bootloaders take it as a sync.
+                    if (downloadMode && Get("bootloader", "") == "c161") { Send("\u00D5"); StartImage("bootcode", -1); }
                     continue;
                 }
+                if (frameImage != null && (b == 1 || b == 2)) { Frame(pty, b); continue; }
                 if (b == '\n' && afterCR) { afterCR = false; continue; }
                 afterCR = b == '\r';
                 if (b == '\r' || b == '\n') { Handle(line.ToString()); line.Clear(); }
