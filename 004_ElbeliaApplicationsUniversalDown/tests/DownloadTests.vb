@@ -28,7 +28,7 @@ Public Class DownloadTests
     ''' Device check, file chosen for the panel, download tab, Start; the end dialog is finished.
     ''' Returns the task's icon (1 good, 0 bad) and the messages shown.
     ''' </summary>
-    Private Shared Function Download(ByVal main As frmUniversalDownload, ByVal device As ElbeliaDeviceTyp, ByVal field As String, ByVal file As String, ByRef messages As List(Of String)) As Integer
+    Private Shared Function Download(ByVal main As frmUniversalDownload, ByVal device As ElbeliaDeviceTyp, ByVal field As String, ByVal file As String, ByRef messages As List(Of String), ParamArray answers As DialogResult()) As Integer
         main.ListBox_DeviceList.SelectedItem = device
         AnswerDialogs(Sub() main.Button_Device_Next.PerformClick())
         Assert.Same(main.Slieder_BalanceTool.collapsablePanel3, main.Slieder_BalanceTool.selectedTab)
@@ -40,7 +40,7 @@ Public Class DownloadTests
                                        ended = True
                                        d.Button_Finish.PerformClick()
                                    End Sub)
-        messages = AnswerDialogs(Sub() main.Button_Download_Start.PerformClick())
+        messages = AnswerDialogs(Sub() main.Button_Download_Start.PerformClick(), answers)
         Assert.True(ended)
         Return main.ListView_DownloadTask.Items(0).ImageIndex
     End Function
@@ -97,6 +97,36 @@ Public Class DownloadTests
         Assert.Equal(&H40000, flash.Length)
         Assert.Equal(IO.File.ReadAllBytes(file), flash.Take(2000))
         Assert.True(flash.Skip(2000).All(Function(b) b = &HFF))
+    End Sub
+
+    <Fact>
+    Public Sub DraftshieldDownloadGoesThroughThe78KBootloader()
+        Dim folder As String = NewFolder("download78K")
+        Dim file As String = MakeFile(folder, "A60-0101-02.bin", 900)
+        Using balance As New BalanceOnPty("--name ""EP 2200"" --software A00-0107-03 --options draftshield --corrupt 1 --store " & folder)
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    main.DropDownPanel_MainDevice.Checked = False
+                    Dim messages As List(Of String) = Nothing
+                    Download(main, ElbeliaDeviceTyp.EP, "draftshield_Binary", file, messages, DialogResult.Yes)
+                    Assert.Contains(messages, Function(m) m.Contains("Set the Jumper on the Draftshield"))
+                    Assert.Contains(messages, Function(m) m.Contains("Device abort with Message: STATUS_CSE"))
+                End Sub)
+            Assert.True(balance.Got("PIDOWNLOAD 1"))
+        End Using
+        Using balance As New BalanceOnPty("--name ""EP 2200"" --software A00-0107-03 --options draftshield --store " & folder)
+            RunProgram({},
+                Sub(main)
+                    main.DropDownPanel_MainDevice.Checked = False
+                    Dim messages As List(Of String) = Nothing
+                    Download(main, ElbeliaDeviceTyp.EP, "draftshield_Binary", file, messages, DialogResult.Yes)
+                    Assert.Contains(messages, Function(m) m.Contains("Remove the jumper from the Draftshield"))
+                End Sub)
+        End Using
+        Dim flash As Byte() = IO.File.ReadAllBytes(Path.Combine(folder, "module.bin"))
+        Assert.Equal(&H8000, flash.Length)
+        Assert.Equal(IO.File.ReadAllBytes(file), flash.Take(900))
     End Sub
 
     <Fact>
