@@ -219,7 +219,7 @@ Partial Public Class frmUniversalDownload
     ''' </summary>
     Private language_File As LanguageFile
 
-    Private language_options As modDeclaration.TLanguageOptions
+    Private language_options As New modDeclaration.TLanguageOptions(New String(MAX_LANGUAGE - 1) {})
     Private runDownload As Boolean
     ''' <summary>
     ''' Queue is first-in, first-out, so tasks leave in the order they were added. Peek or Dequeue

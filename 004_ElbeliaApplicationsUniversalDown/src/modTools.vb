@@ -35,7 +35,7 @@ Module modTools
 
         dResult = file_openFileDlg.ShowDialog()
         If dResult = Windows.Forms.DialogResult.OK Then
-            initDirectory = Left(file_openFileDlg.FileName, file_openFileDlg.FileName.LastIndexOf("\"c))
+            initDirectory = IO.Path.GetDirectoryName(file_openFileDlg.FileName) ' the folder of the file, whichever separator the system uses
             My.Settings.Save()
             dialogFileName = file_openFileDlg.FileName
         End If

@@ -9,7 +9,7 @@ Public Class LanguageFileTests
     ''' Converts the test workbook as the LanguageConverter form does: info, version and data
     ''' through modLanguageConvert into a dsLanguage written with WriteXml.
     ''' </summary>
-    Private Shared Function ConvertWorkbook() As String
+    Friend Shared Function ConvertWorkbook() As String
         Dim sheet As New FileInfo(Path.Combine(AppContext.BaseDirectory, "data", "language.xlsx"))
         Dim typ As TExcelApplicationTyp = ExcelReader.Check_Installed_Application()
         Dim data As New dsLanguage()

@@ -70,6 +70,25 @@ Public Module ProgramRun
     End Sub
 
     ''' <summary>
+    ''' Types file into the next file dialog of the program (modTools_OpenFileDialog) and presses
+    ''' its Open button.
+    ''' </summary>
+    Public Sub ChooseFileInNextDialog(ByVal file As String)
+        Dim timer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub()
+                Dim dialog = CType(GetType(frmUniversalDownload).Assembly.GetType("Elbelia.Applications.UniversalDownload.modTools").GetProperty("file_openFileDlg", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), OpenFileDialog)
+                Dim shown As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso f.GetType().Name <> "MessageBoxForm")
+                If dialog Is Nothing OrElse shown Is Nothing Then Return
+                timer.Stop()
+                Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), Control).Text = file
+                CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
+            End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>
     ''' Keeps the window working until condition holds, for at most the given seconds.
     ''' </summary>
     Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 10) As Boolean
