@@ -33,6 +33,8 @@ Public Class DownloadTests
         AnswerDialogs(Sub() main.Button_Device_Next.PerformClick())
         Assert.Same(main.Slieder_BalanceTool.collapsablePanel3, main.Slieder_BalanceTool.selectedTab)
         GetType(frmUniversalDownload).GetField(field, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(main, New BinaryFile(file))
+        ' The panels' check boxes are stored settings: only the processor panel follows the test.
+        main.DropDownPanel_MainDevice.Checked = (field = "processor_Binary")
         main.Slieder_BalanceTool.FadeToTab(Slieder.TTabSelection.DOWNLOAD)
         Assert.True(main.Button_Download_Start.Enabled)
         Dim ended As Boolean = False
@@ -107,7 +109,6 @@ Public Class DownloadTests
             Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,7,Even,One,None"
             RunProgram({},
                 Sub(main)
-                    main.DropDownPanel_MainDevice.Checked = False
                     Dim messages As List(Of String) = Nothing
                     Download(main, ElbeliaDeviceTyp.EP, "draftshield_Binary", file, messages, DialogResult.Yes)
                     Assert.Contains(messages, Function(m) m.Contains("Set the Jumper on the Draftshield"))
@@ -118,7 +119,6 @@ Public Class DownloadTests
         Using balance As New BalanceOnPty("--name ""EP 2200"" --software A00-0107-03 --options draftshield --store " & folder)
             RunProgram({},
                 Sub(main)
-                    main.DropDownPanel_MainDevice.Checked = False
                     Dim messages As List(Of String) = Nothing
                     Download(main, ElbeliaDeviceTyp.EP, "draftshield_Binary", file, messages, DialogResult.Yes)
                     Assert.Contains(messages, Function(m) m.Contains("Remove the jumper from the Draftshield"))
@@ -127,6 +127,49 @@ Public Class DownloadTests
         Dim flash As Byte() = IO.File.ReadAllBytes(Path.Combine(folder, "module.bin"))
         Assert.Equal(&H8000, flash.Length)
         Assert.Equal(IO.File.ReadAllBytes(file), flash.Take(900))
+    End Sub
+
+    ''' <summary>
+    ''' An S-record file (S3 records of 32 bytes) with the given bytes from address on.
+    ''' </summary>
+    Private Shared Function SRecords(ByVal address As UInteger, ByVal data As Byte()) As String
+        Dim text As New Text.StringBuilder
+        For offset As Integer = 0 To data.Length - 1 Step 32
+            Dim record As New List(Of Byte) From {37}
+            record.AddRange(BitConverter.GetBytes(CUInt(address + offset)).Reverse())
+            record.AddRange(data.Skip(offset).Take(32))
+            record.Add(CByte(Not (record.Sum(Function(b) CInt(b)) And &HFF) And &HFF))
+            text.AppendLine("S3" & String.Concat(record.Select(Function(b) b.ToString("X2"))))
+        Next
+        Return text.ToString()
+    End Function
+
+    <Fact>
+    Public Sub RX630DownloadOfAnAdvancedDeviceProgramsTheSRecordBlocks()
+        Dim folder As String = NewFolder("downloadRX")
+        Dim low(511) As Byte, high(127) As Byte
+        Call New Random(1).NextBytes(low)
+        Call New Random(2).NextBytes(high)
+        Dim file As String = Path.Combine(folder, "rx.mot")
+        IO.File.WriteAllText(file, SRecords(&HFFF80000UI, low) & SRecords(&HFFFFFF80UI, high) & "S70500000000FA" & vbCrLf)
+        Using balance As New BalanceOnPty("--name RX --software R00-0101-01 --bootloader rx630 --store " & folder)
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,8,None,One,None"
+            RunProgram({},
+                Sub(main)
+                    WhenShown(Of Form)(Sub(dialog)
+                                           Dim choice = dialog.Controls.OfType(Of CtrlBalanceTypSelection).Single()
+                                           choice.RadioButton_rx.Checked = True
+                                           dialog.AcceptButton.PerformClick()
+                                       End Sub, Function(f) f.Controls.OfType(Of CtrlBalanceTypSelection).Any())
+                    Dim messages As List(Of String) = Nothing
+                    Download(main, ElbeliaDeviceTyp.Advanced, "processor_Binary", file, messages)
+                    Assert.Empty(messages)
+                End Sub)
+            Assert.True(balance.Got("RX 20"))
+        End Using
+        Dim flash As Byte() = IO.File.ReadAllBytes(Path.Combine(folder, "rx630.bin"))
+        Assert.Equal(low, flash.Take(512))
+        Assert.Equal(high, flash.Skip(flash.Length - 128))
     End Sub
 
     <Fact>

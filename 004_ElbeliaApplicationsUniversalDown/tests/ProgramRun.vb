@@ -52,11 +52,11 @@ Public Module ProgramRun
     ''' Runs test on the first visible window of type T once it opens (a modal dialog, say);
     ''' a failure in it fails the program run.
     ''' </summary>
-    Public Sub WhenShown(Of T As Form)(ByVal test As Action(Of T))
+    Public Sub WhenShown(Of T As Form)(ByVal test As Action(Of T), Optional ByVal which As Func(Of T, Boolean) = Nothing)
         Dim timer As New Windows.Forms.Timer With {.Interval = 200}
         AddHandler timer.Tick,
             Sub()
-                Dim shown As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+                Dim shown As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (which Is Nothing OrElse which(f)))
                 If shown Is Nothing Then Return
                 timer.Stop()
                 Try

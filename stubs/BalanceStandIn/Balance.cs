@@ -17,7 +17,7 @@ namespace BalanceStandIn
             "  [--eeprom-software CODE] [--register NAME=HEX10] [--language-version 3.07] [--languages A,B,,,]\n" +
             "  [--store DIR]   (images the program downloads are written there as NAME.bin)\n" +
             "  [--corrupt 1]   (the first byte of each image is taken wrongly, as on a bad line)\n" +
-            "  [--bootloader c161|v850]   (what DOWNLOAD starts; else the 51 download)";
+            "  [--bootloader c161|v850|rx630]   (what DOWNLOAD starts; else the 51 download)";
 
         static readonly Encoding Latin = Encoding.GetEncoding(1252);
         readonly Dictionary<string, string> settings = new Dictionary<string, string>();
@@ -29,6 +29,8 @@ namespace BalanceStandIn
         string selectedRegister;
         bool ackMode, eepromUnlocked, downloadMode, loadcell, smartboxFlash;
         string imageName, frameImage;
+        bool rxMode;
+        readonly SortedDictionary<uint, byte[]> rxFlash = new SortedDictionary<uint, byte[]>();
         readonly List<byte> frameData = new List<byte>();
         long imageSize;
         readonly List<byte> image = new List<byte>();
@@ -169,6 +171,44 @@ namespace BalanceStandIn
             }
         }
 
+        /// <summary>
+        /// One command of the RX630 boot mode: bit rate adjustment, device enquiry and selection,
+        /// clock and frequency, ID check, program selection, 256-byte program blocks with address
+        /// and sum (-(all bytes) modulo 256), and the termination block.
+        /// </summary>
+        void RxCommand(Pty pty, int command)
+        {
+            Func<int, byte[]> take = n => Enumerable.Range(0, n).Select(i => (byte)pty.ReadByte(2000)).ToArray();
+            Action<byte> answer = b => output.Write(new[] { b });
+            Console.Error.WriteLine("< RX " + command.ToString("X2"));
+            switch (command)
+            {
+                case 0x55: answer(0xE6); break;
+                case 0x20:
+                    var reply = new List<byte> { 0x30, 7, 1, 4, 0x38, 0x36, 0x33, 0x30, 0x52 };
+                    reply.Add((byte)(-reply.Sum(x => x) & 0xFF));
+                    output.Write(reply.ToArray());
+                    break;
+                case 0x10: take(6); answer(6); break;
+                case 0x11: take(3); answer(6); break;
+                case 0x3F: take(9); answer(6); break;
+                case 0x06: case 0x43: answer(6); break;
+                case 0x40: answer(0x26); break;
+                case 0x50:
+                    var address = take(4);
+                    bool end = address.All(x => x == 0xFF);
+                    var data = end ? new byte[0] : take(256);
+                    int sum = pty.ReadByte(2000);
+                    bool good = ((0x50 + address.Sum(x => x) + data.Sum(x => x) + sum) & 0xFF) == 0;
+                    if (good && !end) rxFlash[BitConverter.ToUInt32(address.Reverse().ToArray(), 0)] = data;
+                    answer((byte)(good ? 6 : 0x15));
+                    if (end && Has("store"))
+                        File.WriteAllBytes(Path.Combine(Get("store", ""), "rx630.bin"), rxFlash.OrderBy(p => p.Key).SelectMany(p => p.Value).ToArray());
+                    if (end) rxMode = false;
+                    break;
+            }
+        }
+
         void StartImage(string name, long size)
         {
             imageName = name;
@@ -211,14 +251,18 @@ namespace BalanceStandIn
                     continue;
                 }
                 int b = pty.ReadByte();
+                if (b == 0 && rxMode) { output.Write(new byte[] { 0 }); continue; }
                 if (b == 0)
                 {
                     // A zero byte wakes the C161 bootloader (after DOWNLOAD), which answers its ID
-                    // and then takes the bootcode; the V850 and 78K bootloaders take it as a sync.
+                    // and then takes the bootcode; the V850 and 78K bootloaders take it as a sync;
+                    // the RX630 boot mode answers it (bit rate adjustment) and takes commands.
                     if (downloadMode && Get("bootloader", "") == "c161") { Send("\u00D5"); StartImage("bootcode", -1); }
+                    if (downloadMode && Get("bootloader", "") == "rx630") { rxMode = true; output.Write(new byte[] { 0 }); }
                     continue;
                 }
                 if (frameImage != null && (b == 1 || b == 2)) { Frame(pty, b); continue; }
+                if (rxMode) { RxCommand(pty, b); continue; }
                 if (b == '\n' && afterCR) { afterCR = false; continue; }
                 afterCR = b == '\r';
                 if (b == '\r' || b == '\n') { Handle(line.ToString()); line.Clear(); }
