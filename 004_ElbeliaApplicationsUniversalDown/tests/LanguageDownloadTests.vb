@@ -46,4 +46,26 @@ Public Class LanguageDownloadTests
                 End Sub)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ClearAllLanguagesEmptiesEverySlot()
+        Using balance As New BalanceOnPty("--name ""EP 2200"" --software A00-0107-03 --options language --languages Espanol,Italiano,,,")
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    main.ListBox_DeviceList.SelectedItem = ElbeliaDeviceTyp.EP
+                    AnswerDialogs(Sub() main.Button_Device_Next.PerformClick())
+                    main.DropDownPanel_MainDevice.Checked = False
+                    main.DropDownPanel_Language.Checked = True
+                    main.CheckBox_LanguageClearAll.Checked = True
+                    main.Slieder_BalanceTool.FadeToTab(Slieder.TTabSelection.DOWNLOAD)
+                    WhenShown(Of frmDialogEnd)(Sub(d) d.Button_Back.PerformClick())
+                    Assert.Empty(AnswerDialogs(Sub() main.Button_Download_Start.PerformClick()))
+                    main.ListBox_DeviceList.SelectedItem = ElbeliaDeviceTyp.EP
+                    AnswerDialogs(Sub() main.Button_Device_Next.PerformClick())
+                    Assert.Equal("-", main.DataGridView_StoredLanguage.Rows(0).Cells(0).Value)
+                    Assert.Equal("-", main.DataGridView_StoredLanguage.Rows(0).Cells(1).Value)
+                End Sub)
+        End Using
+    End Sub
 End Class
