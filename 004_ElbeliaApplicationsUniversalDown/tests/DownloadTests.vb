@@ -25,16 +25,24 @@ Public Class DownloadTests
     End Function
 
     ''' <summary>
-    ''' Device check, file chosen for the panel, download tab, Start; the end dialog is finished.
-    ''' Returns the task's icon (1 good, 0 bad) and the messages shown.
+    ''' Device check, a file chosen for each panel (field of the form = file), download tab, Start;
+    ''' the end dialog is finished. Returns the first task's icon (1 good, 0 bad) and the messages.
     ''' </summary>
     Private Shared Function Download(ByVal main As frmUniversalDownload, ByVal device As ElbeliaDeviceTyp, ByVal field As String, ByVal file As String, ByRef messages As List(Of String), ParamArray answers As DialogResult()) As Integer
+        Return Download(main, device, New Dictionary(Of String, String) From {{field, file}}, messages, answers)
+    End Function
+
+    Private Shared Function Download(ByVal main As frmUniversalDownload, ByVal device As ElbeliaDeviceTyp, ByVal files As Dictionary(Of String, String), ByRef messages As List(Of String), ParamArray answers As DialogResult()) As Integer
         main.ListBox_DeviceList.SelectedItem = device
-        AnswerDialogs(Sub() main.Button_Device_Next.PerformClick())
+        AnswerDialogs(Sub() main.Button_Device_Next.PerformClick(), DialogResult.Yes)
         Assert.Same(main.Slieder_BalanceTool.collapsablePanel3, main.Slieder_BalanceTool.selectedTab)
-        GetType(frmUniversalDownload).GetField(field, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(main, New BinaryFile(file))
-        ' The panels' check boxes are stored settings: only the processor panel follows the test.
-        main.DropDownPanel_MainDevice.Checked = (field = "processor_Binary")
+        For Each chosen In files
+            GetType(frmUniversalDownload).GetField(chosen.Key, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(main, New BinaryFile(chosen.Value))
+        Next
+        ' The panels' check boxes are stored settings: the processor panel follows the test.
+        main.DropDownPanel_MainDevice.Checked = files.ContainsKey("processor_Binary")
+        main.DropDownPanel_DryerUnit.Checked = True
+        main.DropDownPanel_Loadcell.Checked = True
         main.Slieder_BalanceTool.FadeToTab(Slieder.TTabSelection.DOWNLOAD)
         Assert.True(main.Button_Download_Start.Enabled)
         Dim ended As Boolean = False
@@ -173,11 +181,75 @@ Public Class DownloadTests
     End Sub
 
     <Fact>
+    Public Sub DryerXM50ProcessorAndHeatingUnitInOneRun()
+        Dim folder As String = NewFolder("downloadXM50")
+        Dim processor As String = MakeFile(folder, "C00-0102-02.bin", 1200)
+        Dim heating As String = MakeFile(folder, "C10-0101-02.bin", 600)
+        Using balance As New BalanceOnPty("--name XM50 --software C00-0102-01 --bid2 C00-0102-01 --options dryer --bootloader v850 --store " & folder)
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim messages As List(Of String) = Nothing
+                    Download(main, ElbeliaDeviceTyp.XM50, New Dictionary(Of String, String) From {{"processor_Binary", processor}, {"dryerUnit_Binary", heating}}, messages, DialogResult.OK, DialogResult.Yes)
+                    Assert.Equal(2, main.ListView_DownloadTask.Items.Count)
+                    Assert.Contains(messages, Function(m) m.Contains("Set the Jumper on the Heating Unit"))
+                    Assert.Contains(messages, Function(m) m.Contains("Remove the jumper from the Heating Unit"))
+                End Sub)
+            Assert.True(balance.Got("STATE"))
+        End Using
+        Assert.Equal(IO.File.ReadAllBytes(processor), IO.File.ReadAllBytes(Path.Combine(folder, "v850.bin")).Take(1200))
+        Assert.Equal(IO.File.ReadAllBytes(heating), IO.File.ReadAllBytes(Path.Combine(folder, "module.bin")).Take(600))
+    End Sub
+
+    <Fact>
+    Public Sub DryerXM60TakesThe51Download()
+        Dim folder As String = NewFolder("downloadXM60")
+        Dim file As String = MakeFile(folder, "N50-0101-02.bin", 256)
+        Using balance As New BalanceOnPty("--name XM60 --software N50-0101-01 --store " & folder)
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim messages As List(Of String) = Nothing
+                    Assert.Equal(1, Download(main, ElbeliaDeviceTyp.XM60, "processor_Binary", file, messages))
+                    Assert.Empty(messages)
+                End Sub)
+        End Using
+        Assert.Equal(IO.File.ReadAllBytes(file), IO.File.ReadAllBytes(Path.Combine(folder, "flash51.bin")))
+    End Sub
+
+    <Fact>
+    Public Sub TerminalIBKProcessorByC161AndLoadcellBy51()
+        Dim folder As String = NewFolder("download490")
+        Dim processor As String = MakeFile(folder, "X00-0101-02.bin", 800)
+        Dim loadcell As String = MakeFile(folder, "X00-0201-02.bin", 384)
+        UseBootcodeBesideTheTests()
+        Using balance As New BalanceOnPty("--name ""IBK 1"" --software X00-0101-01 --bid2 IBK --bootloader c161 --store " & folder)
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,8,None,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim messages As List(Of String) = Nothing
+                    Download(main, ElbeliaDeviceTyp.IBK_ITK_ISK, New Dictionary(Of String, String) From {{"processor_Binary", processor}, {"loadcell_Binary", loadcell}}, messages)
+                    Assert.Equal(2, main.ListView_DownloadTask.Items.Count)
+                    Assert.Empty(messages)
+                End Sub)
+            Assert.True(balance.Got("BT1"))
+        End Using
+        Assert.Equal(IO.File.ReadAllBytes(processor), IO.File.ReadAllBytes(Path.Combine(folder, "flash161.bin")))
+        Assert.Equal(IO.File.ReadAllBytes(loadcell), IO.File.ReadAllBytes(Path.Combine(folder, "loadcell.bin")))
+    End Sub
+
+    ''' <summary>
+    ''' The bootcode lies beside the program; here the program is a test host elsewhere.
+    ''' </summary>
+    Private Shared Sub UseBootcodeBesideTheTests()
+        GetType(frmUniversalDownload).Assembly.GetType("Elbelia.Applications.UniversalDownload.modDownload_C161").GetField("BOOTLOADER_FILEPATH", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Path.Combine(AppContext.BaseDirectory, "Files", "Bootcode.cod"))
+    End Sub
+
+    <Fact>
     Public Sub C161DownloadSendsBootcodeSizeAndFile()
         Dim folder As String = NewFolder("download161")
         Dim file As String = MakeFile(folder, "V00-0101-02.bin", 1500)
-        ' The bootcode lies beside the program; here the program is a test host elsewhere.
-        GetType(frmUniversalDownload).Assembly.GetType("Elbelia.Applications.UniversalDownload.modDownload_C161").GetField("BOOTLOADER_FILEPATH", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Path.Combine(AppContext.BaseDirectory, "Files", "Bootcode.cod"))
+        UseBootcodeBesideTheTests()
         Using balance As New BalanceOnPty("--name XR --software V00-0101-01 --bootloader c161 --store " & folder)
             Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",600,7,Even,One,None"
             RunProgram({},
