@@ -43,6 +43,7 @@ Public Class DownloadTests
         main.DropDownPanel_MainDevice.Checked = files.ContainsKey("processor_Binary")
         main.DropDownPanel_DryerUnit.Checked = True
         main.DropDownPanel_Loadcell.Checked = True
+        main.DropDownPanel_SlideInModul.Checked = True
         main.Slieder_BalanceTool.FadeToTab(Slieder.TTabSelection.DOWNLOAD)
         Assert.True(main.Button_Download_Start.Enabled)
         Dim ended As Boolean = False
@@ -107,6 +108,61 @@ Public Class DownloadTests
         Assert.Equal(&H40000, flash.Length)
         Assert.Equal(IO.File.ReadAllBytes(file), flash.Take(2000))
         Assert.True(flash.Skip(2000).All(Function(b) b = &HFF))
+    End Sub
+
+    <Fact>
+    Public Sub V850CancelStopsTheDownloadAndMarksTheTaskBad()
+        Dim folder As String = NewFolder("downloadCancel")
+        Dim file As String = MakeFile(folder, "A00-0107-04.bin", 2000)
+        Using balance As New BalanceOnPty("--name ""EP 2200"" --software A00-0107-03 --bootloader v850 --store " & folder)
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim cancel As New Windows.Forms.Timer With {.Interval = 100}
+                    AddHandler cancel.Tick, Sub()
+                                                If Not balance.Received.ToArray().Any(Function(l) l.StartsWith("STX")) Then Return
+                                                cancel.Stop()
+                                                main.Button_Download_Start.PerformClick()
+                                            End Sub
+                    cancel.Start()
+                    Dim messages As List(Of String) = Nothing
+                    Assert.Equal(0, Download(main, ElbeliaDeviceTyp.EP, "processor_Binary", file, messages))
+                End Sub)
+        End Using
+        Assert.False(IO.File.Exists(Path.Combine(folder, "v850.bin")))
+    End Sub
+
+    <Fact>
+    Public Sub V850FileTooLargeForTheFlashIsRefused()
+        Dim folder As String = NewFolder("downloadLarge")
+        Dim file As String = MakeFile(folder, "A00-0107-04.bin", &HA0000)
+        Using balance As New BalanceOnPty("--name ""EP 2200"" --software A00-0107-03 --bootloader v850")
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim messages As List(Of String) = Nothing
+                    Assert.Equal(0, Download(main, ElbeliaDeviceTyp.EP, "processor_Binary", file, messages))
+                    Assert.Contains(messages, Function(m) m.Contains("Device abort with Message STATUS_PMEAs"))
+                End Sub)
+            Assert.False(balance.Received.ToArray().Any(Function(l) l.StartsWith("STX")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UsbHostSlideInIsLoadedAt20MHz()
+        Dim folder As String = NewFolder("downloadSlideIn")
+        Dim file As String = MakeFile(folder, "A56-0101-02.bin", 700)
+        Using balance As New BalanceOnPty("--name ""EP 2200"" --software A00-0107-03 --options slidein --slidein A56-0101-01 --store " & folder)
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim messages As List(Of String) = Nothing
+                    Assert.Equal(1, Download(main, ElbeliaDeviceTyp.EP, "slideInModul_Binary", file, messages, DialogResult.Yes))
+                End Sub)
+            Assert.True(balance.Got("PIDOWNLOAD 2"))
+            Assert.True(balance.Got("SOH 90 02000005"))
+        End Using
+        Assert.Equal(IO.File.ReadAllBytes(file), IO.File.ReadAllBytes(Path.Combine(folder, "slidein.bin")).Take(700))
     End Sub
 
     <Fact>

@@ -158,7 +158,7 @@ namespace BalanceStandIn
             int sum = pty.ReadByte(2000), end = pty.ReadByte(2000);
             bool good = ((len + body.Sum(x => x) + sum) & 0xFF) == 0 && (end == 3 || (start == 2 && end == 0x17))
                 && !(Has("corrupt") && start == 2 && frameData.Count == 0);
-            Console.Error.WriteLine("< " + (start == 1 ? "SOH " + (body.Length > 0 ? body[0].ToString("X2") : "") : "STX " + count));
+            Console.Error.WriteLine("< " + (start == 1 ? ("SOH " + string.Concat(body.Take(1).Select(x => x.ToString("X2"))) + " " + string.Concat(body.Skip(1).Select(x => x.ToString("X2")))).Trim() : "STX " + count));
             if (start == 1 && good && body.Length > 0 && body[0] == 0x9A) return; // baud rate: changed, not answered
             if (start == 2 && good) frameData.AddRange(body);
             byte status = (byte)(good ? 6 : 7);
