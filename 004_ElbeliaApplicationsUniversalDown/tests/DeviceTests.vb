@@ -73,6 +73,19 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
+    Public Sub IskBehindASmartboxIsTakenWithTheSmartboxCode()
+        Using balance As New BalanceOnPty("--name ""ISK 1"" --software X00-0101-01 --bid2 ISK --smartbox X0X-0105-01")
+            UseBalancePort("9600,8,None,One,None")
+            RunProgram({},
+                Sub(main)
+                    Assert.Empty(NextTab(main, ElbeliaDeviceTyp.IBK_ITK_ISK))
+                    Assert.IsType(Of Device490)(selectedDevice)
+                    Assert.True(selectedDevice.isSmartboxConnected)
+                End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AutoFindNamesAndSelectsTheDevice()
         Using balance As New BalanceOnPty(EP)
             UseBalancePort()

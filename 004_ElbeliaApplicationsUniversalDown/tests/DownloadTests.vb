@@ -76,6 +76,52 @@ Public Class DownloadTests
     End Sub
 
     <Fact>
+    Public Sub EndDialogRepeatRunsTheDownloadAgain()
+        Dim folder As String = NewFolder("downloadRepeat")
+        Dim file As String = MakeFile(folder, "N01-0203-02.bin", 128)
+        Using balance As New BalanceOnPty("--name XB --software N01-0203-01")
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    main.ListBox_DeviceList.SelectedItem = ElbeliaDeviceTyp.XB
+                    AnswerDialogs(Sub() main.Button_Device_Next.PerformClick())
+                    GetType(frmUniversalDownload).GetField("processor_Binary", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(main, New BinaryFile(file))
+                    main.DropDownPanel_MainDevice.Checked = True
+                    main.Slieder_BalanceTool.FadeToTab(Slieder.TTabSelection.DOWNLOAD)
+                    WhenShown(Of frmDialogEnd)(Sub(first)
+                                                   WhenShown(Of frmDialogEnd)(Sub(second) second.Button_Finish.PerformClick(), Function(d) d IsNot first)
+                                                   first.Button_Repeat.PerformClick()
+                                               End Sub)
+                    AnswerDialogs(Sub() main.Button_Download_Start.PerformClick())
+                End Sub)
+            Assert.Equal(2, balance.Received.ToArray().Count(Function(l) l = "WFADDR 0 80"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeviceThatDoesNotAnswerTheDownloadFailsTheTask()
+        Dim folder As String = NewFolder("downloadNoAnswer")
+        Dim file As String = MakeFile(folder, "N01-0203-02.bin", 128)
+        Using balance As New BalanceOnPty("--name XB --software N01-0203-01 --locked 1")
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim messages As List(Of String) = Nothing
+                    Assert.Equal(0, Download(main, ElbeliaDeviceTyp.XB, "processor_Binary", file, messages))
+                    Assert.Contains(messages, Function(m) m.Contains("Preparing Failed"))
+                End Sub)
+        End Using
+        Using balance As New BalanceOnPty("--name ""EP 2200"" --software A00-0107-03")
+            RunProgram({},
+                Sub(main)
+                    Dim messages As List(Of String) = Nothing
+                    Assert.Equal(0, Download(main, ElbeliaDeviceTyp.EP, "processor_Binary", file, messages, DialogResult.No))
+                    Assert.Contains(messages, Function(m) m.Contains("For first time programming"))
+                End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CorruptedTransferIsSeenByTheChecksum()
         Dim folder As String = NewFolder("download51bad")
         Dim file As String = MakeFile(folder, "N01-0203-02.bin", 300)

@@ -69,6 +69,8 @@ Public Class EepromWriterTests
                     Assert.Equal({"Finished: Eeprom file successfully stored."}, AnswerDialogs(Sub() writer.Button_Store.PerformClick()))
                     Dim stored As String = Directory.GetFiles(TemporaryFolder(writer)).Single()
                     Assert.Equal("990011.pee", Path.GetFileName(stored))
+                    Dim info = AnswerDialogs(Sub() writer.MenuItemTempLocInfo.PerformClick())
+                    Assert.Contains(info, Function(m) m.Contains("990011.pee") AndAlso m.Contains("EP 2200"))
                     writer.TabControl_Main.SelectedTab = writer.TabPage_Download
                     Dim messages = AnswerDialogs(Sub() writer.Button_Download.PerformClick())
                     Assert.Equal({"Finished: Download sucessful."}, messages)

@@ -17,7 +17,8 @@ namespace BalanceStandIn
             "  [--eeprom-software CODE] [--register NAME=HEX10] [--language-version 3.07] [--languages A,B,,,]\n" +
             "  [--store DIR]   (images the program downloads are written there as NAME.bin)\n" +
             "  [--corrupt 1]   (the first byte of each image is taken wrongly, as on a bad line)\n" +
-            "  [--bootloader c161|v850|rx630]   (what DOWNLOAD starts; else the 51 download)";
+            "  [--bootloader c161|v850|rx630]   (what DOWNLOAD starts; else the 51 download)\n" +
+            "  [--locked 1]   (WEEPW does not unlock: no EEPROM writes, no download mode)";
 
         static readonly Encoding Latin = Encoding.GetEncoding(1252);
         readonly Dictionary<string, string> settings = new Dictionary<string, string>();
@@ -100,7 +101,7 @@ namespace BalanceStandIn
                     Lines(new[] { "LNGINFO" }.Concat(Languages.Select((l, i) => (i + 1) + " " + (l == "" ? "-" : l))).ToArray());
             }
             else if (cmd.StartsWith("READE") || cmd.StartsWith("READDR")) ReadEeprom(Convert.ToInt32(cmd.Substring(cmd.StartsWith("READE") ? 5 : 6), 16));
-            else if (cmd == "WEEPW") eepromUnlocked = true;
+            else if (cmd == "WEEPW") eepromUnlocked = !Has("locked");
             else if (cmd == "DOWNLOAD")
             {
                 downloadMode = eepromUnlocked;
