@@ -312,7 +312,6 @@ Partial Public Class frmUniversalDownload
                     listBox.Items.Add(message)
                 Next
 
-                listBox.Sorted = True
                 dialog.CustomControl = listBox
                 dialog.Buttons = {New VDialogButton(VDialogResult.OK), New VDialogButton(VDialogResult.Cancel)}
                 dialog.WindowTitle = "Select Port"

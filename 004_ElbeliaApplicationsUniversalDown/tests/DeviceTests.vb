@@ -115,6 +115,29 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
+    Public Sub SeveralAnsweringPortsAreOfferedInAList()
+        Using first As New BalanceOnPty(EP), second As New BalanceOnPty(EP, "/dev/ttyUSB1")
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = "/dev/ttyNONE0,9600,8,None,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim offered As String() = Nothing
+                    WhenShown(Of Form)(Sub(dialog)
+                                           Dim list = dialog.Controls.OfType(Of ListBox).Single()
+                                           offered = list.Items.Cast(Of String).ToArray()
+                                           list.SelectedIndex = Array.FindIndex(offered, Function(t) t.StartsWith("/dev/ttyUSB1"))
+                                           dialog.AcceptButton.PerformClick()
+                                       End Sub, Function(f) f.Controls.OfType(Of ListBox).Any() AndAlso Not TypeOf f Is frmUniversalDownload)
+                    main.CheckBox_Interface_AutoSettings.Checked = True
+                    NextTab(main, ElbeliaDeviceTyp.EP)
+                    Assert.Equal(2, offered.Length)
+                    Assert.StartsWith("/dev/ttyUSB1,", Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting)
+                    Assert.Equal(ElbeliaDeviceTyp.EP, selectedDevice.typ)
+                End Sub)
+            Assert.True(second.Got("BID"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub InterfaceDialogTalksToTheDeviceAndOkStoresTheSetting()
         Using balance As New BalanceOnPty(EP)
             UseBalancePort("19200,8,None,One,None")
