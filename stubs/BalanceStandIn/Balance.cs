@@ -24,9 +24,8 @@ namespace BalanceStandIn
         readonly Dictionary<string, string> settings = new Dictionary<string, string>();
         readonly HashSet<string> options = new HashSet<string>();
         readonly Dictionary<string, string> registers = new Dictionary<string, string>();
-        public readonly byte[] Eeprom = new byte[1024];
-        public readonly string[] Languages = new string[5];
-        public readonly List<string> Received = new List<string>();
+        readonly byte[] Eeprom = new byte[1024];
+        readonly string[] Languages = new string[5];
         string selectedRegister;
         bool ackMode, eepromUnlocked, downloadMode, loadcell, smartboxFlash;
         string imageName, frameImage;
@@ -35,7 +34,6 @@ namespace BalanceStandIn
         readonly List<byte> frameData = new List<byte>();
         long imageSize;
         readonly List<byte> image = new List<byte>();
-        public int TransferMode;
         Pty output;
 
         public Balance(string[] args)
@@ -64,7 +62,6 @@ namespace BalanceStandIn
         /// <summary>Answers one received line.</summary>
         public void Handle(string line)
         {
-            Received.Add(line);
             Console.Error.WriteLine("< " + line);
             string cmd = line.Trim();
             if (cmd.Length == 0) return;
@@ -119,7 +116,7 @@ namespace BalanceStandIn
             else if (cmd == "PROG_OK" && smartboxFlash) StartImage("smartbox", -1);
             else if (cmd == "N" || cmd == "OFF" || cmd == "ON") { }
             else if (cmd.StartsWith("WRITEE") && eepromUnlocked) WriteEeprom(cmd);
-            else if (cmd.StartsWith("TRANSFER")) TransferMode = int.Parse(cmd.Substring(8));
+            else if (cmd.StartsWith("TRANSFER")) { } // the line speed does not matter on a pseudo-terminal
             else if (cmd == "ACK1") { ackMode = true; Send("\x06"); return; }
             else if (cmd == "ACK0") ackMode = false;
             else if (cmd.StartsWith("SPM") || cmd == "FN") { }
