@@ -223,8 +223,7 @@ Partial Public Class frmUniversalDownload
     Private runDownload As Boolean
     ''' <summary>
     ''' Queue is first-in, first-out, so tasks leave in the order they were added. Peek or Dequeue
-    ''' on an empty Queue throws InvalidOperationException, so check Count first. No New is shown
-    ''' here, so the field is Nothing until assigned.
+    ''' on an empty Queue throws InvalidOperationException, so check Count first.
     ''' </summary>
     Private taskListCollection As New Queue(Of modDeclaration.TTaskListItem)
     Private seletedFont As Font

@@ -3,27 +3,42 @@ Imports Elbelia.Applications.UniversalDownload
 Imports Elbelia.Tools.LanguageConverter
 Imports Xunit
 
+<Collection("program")>
 Public Class LanguageFileTests
 
     ''' <summary>
-    ''' Converts the test workbook as the LanguageConverter form does: info, version and data
-    ''' through modLanguageConvert into a dsLanguage written with WriteXml.
+    ''' Converts workbook (in data) with Tools > LanguageConverter in the running program (intern
+    ''' mode): destination and source picked in the form's file dialogs, then Convert while it is
+    ''' enabled. Returns the destination; messages gets the message boxes the form showed.
     ''' </summary>
-    Friend Shared Function ConvertWorkbook() As String
-        Dim sheet As New FileInfo(Path.Combine(AppContext.BaseDirectory, "data", "language.xlsx"))
-        Dim typ As TExcelApplicationTyp = ExcelReader.Check_Installed_Application()
-        Dim data As New dsLanguage()
-        Dim info As TLanguage() = modLanguageConvert_ReadExcelFileInfo(sheet, typ)
-        data.Tables.Add(modLanguageConvert_ReadExcelFileVersion(sheet, typ))
-        data.Tables.Add(modLanguageConvert_ReadExcelFileData(sheet, info, typ))
-        Dim target As String = Path.Combine(Path.GetTempPath(), "converted." & modLanguage.LANGUAGE_EXTENTION)
-        data.WriteXml(target)
+    Friend Shared Function ConvertWorkbook(Optional ByVal workbook As String = "language.xlsx", Optional ByRef messages As List(Of String) = Nothing) As String
+        Dim target As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & "." & modLanguage.LANGUAGE_EXTENTION)
+        Dim shown As List(Of String) = Nothing
+        RunProgram({"-mode", "@runIntern"},
+            Sub(main)
+                WhenShown(Of LanguageConverter)(
+                    Sub(form)
+                        shown = AnswerDialogs(
+                            Sub()
+                                ChooseFileInNextDialog(target, form.SaveFileDialog_Lang)
+                                form.Button_OpenDest.PerformClick()
+                                ChooseFileInNextDialog(Path.Combine(AppContext.BaseDirectory, "data", workbook), form.OpenFileDialog_Xls)
+                                form.Button_OpenSource.PerformClick()
+                                If form.Button_Convert.Enabled Then form.Button_Convert.PerformClick()
+                            End Sub)
+                        form.Button_Cancel.PerformClick()
+                    End Sub)
+                main.menuitem_LanguageConverter.PerformClick()
+            End Sub)
+        messages = shown
         Return target
     End Function
 
     <Fact>
-    Public Sub ConvertedFileLoadsWithVersionLanguagesAndTexts()
-        Dim file As New LanguageFile(ConvertWorkbook(), True)
+    Public Sub LanguageConverterWritesTheFileLanguageFileReadsAndRefusesAWorkbookWithoutVersion()
+        Dim messages As List(Of String) = Nothing
+        Dim file As New LanguageFile(ConvertWorkbook("language.xlsx", messages), True)
+        Assert.Equal({"Done: Languagefile successful created."}, messages)
         Assert.True(file.dataLoad)
         Assert.Equal("3.07", file.Version.ToString())
         Assert.Equal({"English", "Deutsch", "Francais", ""}, file.languagesAvailable)
@@ -33,6 +48,10 @@ Public Class LanguageFileTests
         Dim notLoaded As New LanguageFile(file.Path, False)
         Assert.False(notLoaded.dataLoad)
         Assert.Equal("3.07", notLoaded.Version.ToString())
+
+        Dim refused As String = ConvertWorkbook("noversion.xlsx", messages)
+        Assert.Equal({"Read Error: Could not ready Language Version."}, messages)
+        Assert.False(IO.File.Exists(refused))
     End Sub
 
     <Fact>

@@ -70,18 +70,17 @@ Public Module ProgramRun
     End Sub
 
     ''' <summary>
-    ''' Types file into the next file dialog of the program (modTools_OpenFileDialog) and presses
-    ''' its Open button.
+    ''' Types file into the next file dialog of the program (modTools_OpenFileDialog, or the given
+    ''' dialog) and presses its Open or Save button.
     ''' </summary>
-    Public Sub ChooseFileInNextDialog(ByVal file As String)
+    Public Sub ChooseFileInNextDialog(ByVal file As String, Optional ByVal fileDialog As FileDialog = Nothing)
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim timer As New Windows.Forms.Timer With {.Interval = 200}
         AddHandler timer.Tick,
             Sub()
-                Dim dialog = CType(GetType(frmUniversalDownload).Assembly.GetType("Elbelia.Applications.UniversalDownload.modTools").GetProperty("file_openFileDlg", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), OpenFileDialog)
-                Dim shown As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso f.GetType().Name <> "MessageBoxForm")
-                If dialog Is Nothing OrElse shown Is Nothing Then Return
+                Dim dialog As FileDialog = If(fileDialog, CType(GetType(frmUniversalDownload).Assembly.GetType("Elbelia.Applications.UniversalDownload.modTools").GetProperty("file_openFileDlg", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), OpenFileDialog))
+                If dialog Is Nothing OrElse Not CType(GetType(FileDialog).GetField("form", flags).GetValue(dialog), Form).Visible Then Return
                 timer.Stop()
-                Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
                 CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), Control).Text = file
                 CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
             End Sub
