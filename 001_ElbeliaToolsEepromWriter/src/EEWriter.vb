@@ -42,10 +42,13 @@ Public Class EEWriter
 		Dim tmp As New TInterfaceSetting(Me.port.Port, Val(Me.port.Baudrate), Me.port.Databits, Me.port.Parity, Me.port.Stopbits, Me.port.Handshake)
 		If dlg.ShowDialog(Me, tmp) = Windows.Forms.DialogResult.OK Then
 			Dim err As String = String.Empty
-			Me.port.AssignTInterfaceSettings(tmp, err)
 			' Kept so ResetTransferToDefault returns to the newly chosen settings rather than the
-			' ones given to ShowDialog.
-			Me.stored_port_settings = tmp
+			' ones given to ShowDialog, once the port took them.
+			If Me.port.AssignTInterfaceSettings(tmp, err) Then
+				Me.stored_port_settings = tmp
+			Else
+				MessageBox.Show(err, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+			End If
 		End If
 	End Sub
 
@@ -210,6 +213,9 @@ Public Class EEWriter
 		End If
 		If Not ApplyTranserModeToPort(port, mode, fast_setting) Then
 			Dim err As String = String.Empty
+			' The device may have switched: TRANSFER0 at the fast rate takes it back as well.
+			port.SendLine("TRANSFER0")
+			delay_ms(200)
 			port.AssignTInterfaceSettings(setting, err)
 			Return False
 		End If
@@ -304,13 +310,13 @@ Public Class EEWriter
 	''' <summary>Init target file to be written to. If target file does not exist, no actions are taken. If it does exist a backup is made</summary>
 	''' <returns>path and filename of target file</returns>
 	Private Function InitDataStoreFile(ByVal name_without_extention As String, ByVal dir As DirectoryInfo) As String
-		' Before an existing .pee is replaced, it is copied to .pNN. NN is the number of files
-		' whose names start with the same text.
+		' Before an existing .pee is replaced, it is copied to .pNN. NN is one above the highest
+		' backup number of the same name.
 		Dim file As New System.IO.FileInfo(dir.FullName & "\" & name_without_extention & ".pee")
 		If file.Exists Then
 			' Example: only "X.pee" exists, so i is 1 and the backup is "X.p01". The next store
 			' finds "X.pee" and "X.p01", so i is 2 and the backup is "X.p02".
-			Dim i As Integer = Me.GetHighestIndex(dir, name_without_extention & "*")
+			Dim i As Integer = Me.GetHighestIndex(dir, name_without_extention)
 			file.CopyTo(dir.FullName & "\" & name_without_extention & ".p" & i.ToString("d2"), True)
 			file.Delete()
 		End If
@@ -371,8 +377,13 @@ Public Class EEWriter
 
 
 	Private Function GetHighestIndex(ByVal dir As DirectoryInfo, ByVal name As String) As Integer
-		' Returns a count of matching files, not a parsed index.
-		Return dir.GetFiles(name, SearchOption.TopDirectoryOnly).Length
+		' The next backup number: one above the highest NN of the name's .pNN files.
+		Dim highest As Integer = 0
+		For Each backup As FileInfo In dir.GetFiles(name & ".p*", SearchOption.TopDirectoryOnly)
+			Dim index As Integer
+			If Integer.TryParse(backup.Extension.Substring(2), index) Then highest = Math.Max(highest, index)
+		Next
+		Return highest + 1
 	End Function
 
 #End Region

@@ -108,29 +108,33 @@ Public Class EepromData
   ''' <returns>true if filesave was successfully</returns>
   Public Function SaveToFile(ByVal path As String, ByRef error_message As String) As Boolean
 
+    Dim filestream As StreamWriter = Nothing
     Try
-      Dim filestream As New StreamWriter(path, False)
+      filestream = New StreamWriter(path, False)
       If filestream Is Nothing Then
         error_message = "Could not open filestream."
         Return False
       End If
 
       'Saving data
+      Dim blocks As New Queue(Of EepromString)(Me.data)
       Do
-        ' Saving empties the queue. With an empty queue, Dequeue throws on the first pass and the
-        ' function returns False.
-        Dim data_bytes As Byte() = Me.data.Dequeue.GetData()
+        ' A copy of the queue is emptied, so the data stays for a later save or transfer. With an
+        ' empty queue, Dequeue throws on the first pass and the function returns False.
+        Dim data_bytes As Byte() = blocks.Dequeue.GetData()
 
         'Write as Data
         filestream.BaseStream.Write(data_bytes, 0, data_bytes.Count)
 
-      Loop Until Me.data.Count = 0
+      Loop Until blocks.Count = 0
 
       'write the device id
       filestream.Write(ConvertBID2EEpromString(Me.Bid))
       filestream.Close()
       Return True
     Catch e As Exception
+      error_message = e.Message
+      If filestream IsNot Nothing Then filestream.Close()
       Return False
     End Try
 
@@ -157,9 +161,9 @@ Public Class EepromData
   ''' returns a string with a minimum length of 16 Chars
   ''' </summary>
   Function FormatStringToLength16(ByVal s As String) As String
-    ' The string is padded with NULs up to a multiple of 16. A length of 20 gives 32, a length of
-    ' 16 stays 16, and an empty string stays empty, so that field disappears when read back.
-    Dim count As Integer = Ceiling(s.Length / 16)
+    ' The string is padded with at least one NUL, which ends the field, up to a multiple of 16.
+    ' A length of 15 gives 16, 16 gives 32, and an empty string gives 16 NULs.
+    Dim count As Integer = Ceiling((s.Length + 1) / 16)
     Return s.PadRight(16 * count, Chr(0))
   End Function
 

@@ -84,6 +84,16 @@ Public Class EepromDataTests
         For block As Integer = 0 To 15
             Assert.Equal(Line(block * 64).ToLower(), back.EnqueueDataLine())
         Next
+
+        ' Saved a second time, with a name of 16 characters: the data is still there, and the
+        ' name stays a field of its own.
+        Dim data As EepromData = FilledData()
+        Assert.True(data.SaveToFile(path, err))
+        data.Bid = New BID("1 250 12345 0 40 00", "EP 2200 Standard", "A00-0107", "990011")
+        Assert.True(data.SaveToFile(path, err), err)
+        Assert.True(back.ReadDataFromFile(path, err), err)
+        Assert.Equal("EP 2200 Standard", back.Bid.DeviceName)
+        Assert.Equal("990011", back.Bid.DeviceSeriesNumber)
     End Sub
 
     <Fact>

@@ -124,7 +124,7 @@ Public Structure TInterfaceSetting
     End Function
 
     ''' <summary>
-    ''' databits is not compared. With And, every comparison runs, and a Nothing name throws.
+    ''' With And, every comparison runs, and a Nothing name throws.
     ''' </summary>
     Public Overrides Function Equals(ByVal obj As System.Object) As Boolean
         Dim s As TInterfaceSetting, o As Object = obj
@@ -132,6 +132,7 @@ Public Structure TInterfaceSetting
         Dim result As Boolean = True
         result = result And Me.name.Equals(s.name)
         result = result And Me.baudrate.Equals(s.baudrate)
+        result = result And Me.databits.Equals(s.databits)
         result = result And Me.parity.Equals(s.parity)
         result = result And Me.stopbits.Equals(s.stopbits)
         result = result And Me.handshake.Equals(s.handshake)

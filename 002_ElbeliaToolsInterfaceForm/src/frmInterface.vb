@@ -302,6 +302,8 @@ Public Class frmInterface
     If iCurrentRoll < 0 Then
       sTempText = tb.Text
     End If
+    ' A typed character such as "&" or "(" has the code of the Up or Down key, but is text.
+    If Not Char.IsControl(e.KeyChar) Then Exit Sub
 
     Select Case CType(AscW(e.KeyChar), Keys)
       Case Keys.Enter
@@ -418,7 +420,7 @@ Public Class frmInterface
         If (data IsNot String.Empty) Then dataReceived_callback.Invoke(data)
         System.Threading.Thread.Sleep(10)
       Catch ex As Exception
-
+        System.Threading.Thread.Sleep(10)
       End Try
     End While
   End Sub
@@ -440,6 +442,8 @@ Public Class frmInterface
 
     Select Case e.KeyCode
       Case 13 'Enter
+        ' Handled here: the key press of this Enter must not send the line again.
+        e.SuppressKeyPress = True
         Try
           ' A repeated command moves to the end, so the history holds each text once, newest last.
           If tb.AutoCompleteCustomSource.Contains(tb.Text) Then

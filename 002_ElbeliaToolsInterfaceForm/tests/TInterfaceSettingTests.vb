@@ -26,11 +26,13 @@ Public Class TInterfaceSettingTests
     End Sub
 
     <Fact>
-    Public Sub EqualsIgnoresDataBitsAndCopyIsIndependent()
+    Public Sub EqualsComparesTheFieldsAndCopyIsIndependent()
         Dim a As New TInterfaceSetting("COM1", 9600, 8, Parity.None, StopBits.One, Handshake.None)
         Dim b As TInterfaceSetting = TInterfaceSetting.Copy(a)
-        b.databits = 7
         Assert.True(a.Equals(b))
+        b.databits = 7
+        Assert.False(a.Equals(b))
+        b.databits = 8
         b.baudrate = 57600
         Assert.False(a.Equals(b))
         Assert.Equal(9600, a.baudrate)

@@ -22,6 +22,7 @@ Public MustInherit Class ExcelReader
 
             If Not hkMSExcel Is Nothing Then
                 retVal = retVal Or TExcelApplicationTyp.MicrosoftExcel
+                hkMSExcel.Close()
             End If
 
             hkRoot.Close()

@@ -139,6 +139,7 @@ Public Class LanguageConverter
 
         Catch ex As Exception
             VDialog.Show("Error while converting: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            sourceFile = Nothing
         Finally
             LanguageConverter_ClearStatusText()
             Panel_All.Enabled = True
@@ -176,12 +177,12 @@ Public Class LanguageConverter
             files = CType(e.Data.GetData(DataFormats.FileDrop), String())
 
             ' The effect stays None unless some file qualifies, which refuses the drop. The
-            ' last dot-separated part is tested, e.g. "C:\t\lang.xls" gives "xls"; "xlsx" also
+            ' extension is tested in any case, e.g. "C:\t\lang.XLS" gives ".xls"; ".xlsx" also
             ' matches, since Contains is used.
             For Each file As String In files
                 fileExt = file.Split(New Char() {"."c}, StringSplitOptions.RemoveEmptyEntries)
 
-                If (fileExt(fileExt.Length - 1).Contains("xls")) Then
+                If (Path.GetExtension(file).ToLower().Contains("xls")) Then
                     e.Effect = DragDropEffects.Copy
                 End If
             Next
@@ -208,7 +209,7 @@ Public Class LanguageConverter
         For Each file As String In files
             fileExt = file.Split(New Char() {"."c}, StringSplitOptions.RemoveEmptyEntries)
 
-            If (fileExt(fileExt.Length - 1).Contains("xls")) Then
+            If (Path.GetExtension(file).ToLower().Contains("xls")) Then
                 retFile = file
             End If
         Next

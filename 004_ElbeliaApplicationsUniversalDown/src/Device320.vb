@@ -145,8 +145,8 @@ Public Class Device320
 				End If
 			End If
 
-			' Reset changes to serialportsettings
-			If smartbox And balanceVersion = String.Empty Then modSerialport_ChangeSettings(tmpIFSetting, TPortChangeOptions.Restore)
+			' Reset changes to serialportsettings when no balance was found
+			If balanceVersion = String.Empty Then modSerialport_ChangeSettings(tmpIFSetting, TPortChangeOptions.Restore)
 
 		Catch ocEx As CancelExeption
 			Return 0

@@ -119,6 +119,7 @@ Public Class Device360
             modSerialport_ReadAllBytes() 'clear buffer
             If modSerialport_SendReceiveCommand("#BID", response, 1000, 4) Then
                 If response(0) = "#" Then
+                    bid = Mid(response.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries)(2), 2)
                 End If
             Else
                 'Try resend With 19200 badraate for APW5 621 (impossible to read)

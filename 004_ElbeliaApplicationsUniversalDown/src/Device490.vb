@@ -140,7 +140,7 @@ Public Class Device490
                 End If
             End If
             'No Device connected - restore old settings (they have an open handle)
-            If dashResponse And devicename = String.Empty Then
+            If devicename = String.Empty Then
                 modSerialport_ChangeSettings(newsetting, TPortChangeOptions.Restore)
             End If
         Catch e As CancelExeption
@@ -214,14 +214,14 @@ success:
             ' BT1 is sent before the loadcell EEPROM read.
             modSerialport_SendLine("BT1")
             response = modDownload_51_ReadSoftwareFromEeprom()
-            If response = String.Empty Then Exit Sub
-            Me.loadcell_softwareCode = response
+            ' An empty read keeps the loadcell code; BT0 below is still sent.
+            If response <> String.Empty Then Me.loadcell_softwareCode = response
         End If
         ' BT0 switches replies back to CR LF, as the #BID parsing above expects.
         modSerialport_SendLine("BT0")
 
-        'smartbox version only for ISK Balances
-        If Me.internTyp = T490InternTyp.ISK Then
+        'smartbox version only for ISK Balances (typ_name stays Nothing when BID2 got no answer)
+        If Me.typ_name IsNot Nothing AndAlso Me.internTyp = T490InternTyp.ISK Then
             If Not modSerialport_SendReceiveCommand("#BID", response, 1000, 3) Then
                 Throw New Exception("ISK Balance cannot query Identifikation from Smartbox.")
             End If

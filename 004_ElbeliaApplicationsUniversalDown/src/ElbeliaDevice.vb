@@ -57,7 +57,7 @@ Public MustInherit Class ElbeliaDevice
 
         deviceOptions = options
         Me.typ = typ
-        isEichwaage = False
+        isEichwaage = eichwaage
     End Sub
 
     ''' <summary>

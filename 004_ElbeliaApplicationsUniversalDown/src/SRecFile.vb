@@ -29,8 +29,7 @@ Public Class SRecFile
 
 
     ''' <summary>
-    ''' Any exception ends parsing silently; packets built up to that point remain and the caller
-    ''' sees no error.
+    ''' Any exception ends parsing and is passed on to the caller.
     ''' </summary>
     Private Sub CreatePacketsFromSRecFile(ByVal file As BinaryFile)
         Try
@@ -42,7 +41,7 @@ Public Class SRecFile
             Do While Not parser.EndOfData
                 currentline = parser.ReadLine
                 ' Only lines starting with "S" are records; every other line is skipped.
-                If currentline(0) <> "S" Then
+                If Not currentline.StartsWith("S") Then
                     'Dontcare
                 Else
                     ' The record type is the single digit after "S"; only S0, S3 and S7 are
@@ -65,7 +64,7 @@ Public Class SRecFile
                             Dim downloadName As String = String.Empty
                             Dim j As Integer
 
-                            For j = 8 To 8 + cntBytes * 2 Step 2
+                            For j = 8 To 8 + cntBytes * 2 - 1 Step 2
                                 val = currentline.Substring(j, 2)
                                 numVal = Convert.ToInt32(val, 16)
                                 downloadName &= ChrW(numVal)
@@ -121,7 +120,9 @@ Public Class SRecFile
                                 currentStartAddress = iAdr
                             End If
 
-                            If iAdr > &HFFFFFF00 Then
+                            ' Addresses from 80000000 hex on are negative as Integer, so the last
+                            ' page (above FFFFFF00 hex) is the range from -255 to -1.
+                            If iAdr > &HFFFFFF00 AndAlso iAdr < 0 Then
                                 Static foundEnd As Boolean = False
                                 If Not foundEnd Then
                                     foundEnd = True
@@ -138,7 +139,7 @@ Public Class SRecFile
                             ' 1010 hex.
                             lastSectionEndAddress = iAdr + cntData
 
-                            If lastSectionEndAddress > &HFFFFFFF0 Then
+                            If lastSectionEndAddress > &HFFFFFFF0 AndAlso lastSectionEndAddress <= 0 Then
                                 CreatePacketsFromSection(currentSection, currentStartAddress)
                             End If
 
@@ -146,7 +147,9 @@ Public Class SRecFile
                     End Select
                 End If
             Loop
+            parser.Close()
         Catch ex As Exception
+            Throw New Exception("Could not read S-record file " & file.FullFilename & ".", ex)
         End Try
     End Sub
 

@@ -162,7 +162,7 @@ Partial Public Class frmUniversalDownload
                 Dim lines As String() = response.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
                 ' The third non-empty line carries the software version, the same entry
                 ' frmMain_CheckSelectedDevice reads from archive(2).
-                device = ElbeliaDevice.GetDeviceFromSoftwareVersion(lines(2))
+                device = ElbeliaDevice.GetDeviceFromSoftwareVersion(If(lines.Length > 2, lines(2), String.Empty))
                 If device Is Nothing Then
                     VDialog.Show("Automatically detection of device failed. Select manually.", "Detection failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Call modLogging_WriteToLog("Autofind failed.", TraceEventType.Error)
@@ -655,9 +655,8 @@ Partial Public Class frmUniversalDownload
     End Sub
 
     ''' <summary>
-    ''' Fills the first five cells of row 0 with all languages. A value is preset only while i is
-    ''' below Length - 1. With three languages, cells 0 and 1 are preset, cell 2 gets the list
-    ''' without a value, and the loop ends before cells 3 and 4.
+    ''' Fills the first five cells of row 0 with all languages. Cell i is preset with language i;
+    ''' with three languages, cells 3 and 4 get the list without a value.
     ''' </summary>
     Private Sub DataGridView_SeletedLanguage_UpdateCombobox(ByVal languages As String(), Optional ByVal visible As Boolean = True)
         Dim cell As DataGridViewComboBoxCell
@@ -668,7 +667,8 @@ Partial Public Class frmUniversalDownload
             cell.Items.AddRange(languages)
 
             If Not (DataGridView_GetLanguagesCount(languages) > i) Then
-                Exit For
+                cell.Value = Nothing
+                Continue For
             End If
 
             cell.Value = languages(i)

@@ -28,7 +28,7 @@ Public NotInheritable Class frmWorkInProgress
 
             parentControl = parent
             With parentControl
-                Me.Location = New Point(.PointToScreen(.Location).X + (.Width - Me.Width) / 2, .PointToScreen(.Location).Y + (.Height - Me.Height) / 2)
+                Me.Location = New Point(.PointToScreen(Point.Empty).X + (.Width - Me.Width) / 2, .PointToScreen(Point.Empty).Y + (.Height - Me.Height) / 2)
                 ' The parent stays disabled until FormClosing re-enables it.
                 parentControl.Enabled = False
             End With

@@ -24,8 +24,10 @@ Module modDownload_51
             fileSize128 = modDownload_51_PrepareDownload(typ, binaryFile)
         End If
 
-        ' A cancel during preparation also leaves -1, so it surfaces as this exception.
+        ' A cancel during preparation also leaves -1, so it surfaces as this exception, with the
+        ' port back on the stored setting.
         If fileSize128 = -1 Then
+            modSerialport_ChangeSettings(Tools.InterfaceForm.TInterfaceSetting.AssignFromString(My.Settings.serialPortSetting), TPortChangeOptions.None)
             Throw New Exception("Preparing Failed...")
         End If
 
@@ -184,9 +186,8 @@ Module modDownload_51
                 frmUniversalDownload.Download_SetByteStatus(String.Format("{0}/{1} Byte", tmpSize, fileSize128), True)
                 frmUniversalDownload.Download_ProgressBar_SetProgress(index)
 
-                ' Exit Sub still runs Finally, but skips the device restart and the baud reset
-                ' below.
-                If cancelCurrentAction Then Exit Sub
+                ' Exit Try runs Finally and then the device restart and the baud reset below.
+                If cancelCurrentAction Then Exit Try
             End While
 
             'Calculate checksum

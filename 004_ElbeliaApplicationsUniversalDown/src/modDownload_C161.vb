@@ -194,6 +194,7 @@ Module modDownload_C161
         End Try
 
         If cancelCurrentAction Then
+            BinFileReader.Close()
             GoTo Mark_C
         End If
 
@@ -293,6 +294,7 @@ Module modDownload_C161
         End Try
 
         If cancelCurrentAction Then
+            BinFileReader.Close()
             Return
         End If
 
@@ -329,15 +331,19 @@ Module modDownload_C161
         modSerialport_Write(Result_Text)
 
         '### SCHRITT 4: Warten auf Download-Ready-Meldung (Handshake)
-        modSerialport_WaitResponce(4000, Result_Text, "H")
+        If modSerialport_WaitResponce(4000, Result_Text, "H") <> 1 And Not cancelCurrentAction Then
+            BinFileReader.Close()
+            Throw New Exception("Handshake Error: Responce was """ & Result_Text & """")
+        End If
 
         '### SCHRITT 5: DATEI ÜBERTRAGEN
         If cancelCurrentAction Then
+            BinFileReader.Close()
             Return
         End If
         Try
             Dim FileLen_String As String
-            ' CInt throws for sizes above Int32.MaxValue. The Catch below only logs it.
+            ' CInt throws for sizes above Int32.MaxValue. The Catch below logs it and passes it on.
             Dim FileLen_Int32 As Integer = CInt(binFile.Filesize)
             Dim FilePos As Long = BinFileReader.BaseStream.Position
             Dim ByteBuffer As Byte() = Nothing
@@ -373,7 +379,7 @@ Module modDownload_C161
                     Result_Text = String.Empty
                     If (modSerialport_WaitResponce(10000, Result_Text, "P") <> 1) Then
                         VDialog.Show(frmUniversalDownload, "Communication Error: No Handshake received.", "Communication Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        ' Caught by the Catch below, so after the dialog the error is only logged.
+                        ' Caught by the Catch below, which logs it and passes it on.
                         Throw New Exception("Handshake Error: Responce was """ & Result_Text & """")
                     End If
 
@@ -411,8 +417,9 @@ Module modDownload_C161
 
             'Datei schließen
         Catch ex As Exception
-            ' Errors are logged only and never passed to the caller.
+            ' Errors are logged and passed to the caller, which marks the task as failed.
             modLogging_WriteToLog(ex)
+            Throw
         Finally
             BinFileReader.Close()
         End Try

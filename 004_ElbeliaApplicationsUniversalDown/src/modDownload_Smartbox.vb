@@ -42,13 +42,13 @@ Module modDownload_Smartbox
         'change string format 01 --> later  2digits
         Dim fSize_String As String
         ' Size is rounded up to whole 64 KiB blocks. 150000 bytes gives 3, sent as "F_SIZE 03",
-        ' and Size = 196608. The "0" prefix yields two digits only for 1 to 9.
+        ' and Size = 196608. The count is sent with two digits.
         fSize_String = CStr(Math.Ceiling(binary.Filesize / (2 ^ 16)))
 
         Size = CLng(Val(fSize_String) * (2 ^ 16))
 
         Answer = String.Empty
-        modSerialport_SendReceiveCommand("F_SIZE 0" & fSize_String, Answer, 3000, 1)
+        modSerialport_SendReceiveCommand("F_SIZE " & fSize_String.PadLeft(2, "0"c), Answer, 3000, 1)
         ' Any "P" in the answer counts as ready to receive.
         Pos = Answer.IndexOf("P")
 

@@ -603,6 +603,7 @@ Module modDownload_V850_78K
                 Throw New Exception
             End If
         Catch
+            If reader IsNot Nothing Then reader.Close()
             Return TStatus_V850_78K.STATUS_PMEAs
         End Try
 
@@ -650,9 +651,11 @@ Module modDownload_V850_78K
             ' Cancelling stops between blocks. The callers test cancelCurrentAction in their
             ' Finally blocks before they look at status.
             If cancelCurrentAction Then
+                reader.Close()
                 Exit Function
             End If
         End While
+        reader.Close()
         frmUniversalDownload.Download_SetStatusLine("Download Finished", True)
         Return status
     End Function
@@ -760,7 +763,9 @@ Module modDownload_V850_78K
             For i As Byte = 1 To anzahl - 3
                 data_checksum = data_checksum - AscW(answer(i))
             Next
-            checksum = &HFF + ((data_checksum Mod BLOCKSIZE) + 1)
+            ' A total that is a multiple of 256 gives checksum 0 (for example a one-byte busy
+            ' status FF), not 256.
+            checksum = (&HFF + ((data_checksum Mod BLOCKSIZE) + 1)) Mod BLOCKSIZE
             If checksum = AscW(answer(anzahl - 2)) Then
                 status = AscW(answer(2))
             End If

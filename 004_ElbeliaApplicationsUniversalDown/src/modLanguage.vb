@@ -192,6 +192,7 @@ Module modLanguage
             modSerialport_ReadAllBytes()
 
         Catch ex As Exception
+            Return False
         Finally
             ' Runs even after an error, so the device leaves the info mode and the transfer
             ' session.
@@ -210,11 +211,11 @@ Module modLanguage
         For i As Integer = 1 To info.deviceList.Length
             Dim _language As String = String.Empty
             If i < lines.Length Then
-                _language = Mid(lines(i), InStr(lines(i), " "))
+                _language = Mid(lines(i), InStr(lines(i), " ") + 1)
                 _language = Trim(_language)
                 ' A name whose first three characters are all above 128 is taken to be in the
                 ' device's Cyrillic encoding.
-                If AscW(_language(0)) > 128 AndAlso AscW(_language(1)) > 128 AndAlso AscW(_language(2)) > 128 Then
+                If _language.Length > 2 AndAlso AscW(_language(0)) > 128 AndAlso AscW(_language(1)) > 128 AndAlso AscW(_language(2)) > 128 Then
                     _language = Convert_FromRuski(_language)
                 End If
             End If
@@ -256,11 +257,11 @@ Module modLanguage
             Dim cmd As String
 
             If Not modLanguage_Clear(place) Then
-                Stop
+                Throw New Exception("Place " & place + 1 & " not cleared.")
             End If
 
             If Not modLanguage_WriteVersion(place, file.Version) Then
-                Stop
+                Throw New Exception("Version not written to place " & place + 1 & ".")
             End If
             If name = String.Empty Then Exit Sub
 
@@ -295,6 +296,7 @@ Module modLanguage
         Catch ex As Exception
             VDialog.Show(frmUniversalDownload, "Could not write " & name & " to Flash" & vbCrLf & "Message:" & ex.Message.ToString, "Write Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             modLogging_WriteToLog(ex)
+            Throw
         Finally
 
         End Try

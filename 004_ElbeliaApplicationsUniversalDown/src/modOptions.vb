@@ -57,9 +57,11 @@ Public Module modOptions
             Dim updatetOptions As TDeviceOptions
 
             ' Bit 0 of the SISTATE value flags a fitted slide-in. The mask equals 1, so this tests
-            ' that bit alone.
-            If (slideIn_Sistate And SLIDEIN_ON_MASK) = 1 Then
+            ' that bit alone. -1 (a reply without the tag) flags nothing.
+            If slideIn_Sistate <> -1 AndAlso (slideIn_Sistate And SLIDEIN_ON_MASK) = 1 Then
                 Dim slideIn_Info() As String = modOptions_GetSIID()
+                ' Without a second line the board ID is empty, and the type is None.
+                If slideIn_Info.Length < 2 Then slideIn_Info = {String.Empty, String.Empty}
                 ' The second line of the SIID reply carries the board ID. An unrecognised prefix
                 ' still counts as connected, with type Unkown.
                 slidein_typ = GetSlidInFromBID(slideIn_Info(1))
@@ -107,9 +109,11 @@ Public Module modOptions
         Public Function Update_Info() As TDeviceOptions
             Dim draftshielid_Sistate As Integer = modOptions_GetDSSTATE()
 
-            ' Bit 1 (value 2) of the DSSTATE value flags a fitted draftshield.
-            If (draftshielid_Sistate And DRAFTSHIELD_ON_MASK) = DRAFTSHIELD_ON_MASK Then
+            ' Bit 1 (value 2) of the DSSTATE value flags a fitted draftshield; -1 flags nothing.
+            If draftshielid_Sistate <> -1 AndAlso (draftshielid_Sistate And DRAFTSHIELD_ON_MASK) = DRAFTSHIELD_ON_MASK Then
                 Dim draftshielid_Info() As String = modOptions_GetDSID()
+                ' Without a second line the software code is empty.
+                If draftshielid_Info.Length < 2 Then draftshielid_Info = {String.Empty, String.Empty}
                 currentSoftwareCode = draftshielid_Info(1)
                 isConnected = True
                 Return TDeviceOptions.DRAFTSHIELD
@@ -392,7 +396,7 @@ Public Module modOptions
     Public Function modOptions_isValidLanguageFile(ByVal path As String) As Boolean
         Dim answer As String
         Dim path2 As String
-        path2 = modTools.file_getFullPath()
+        path2 = path
 
         Dim version_past As String
         ' A file with no readable version is rejected before the device is queried.

@@ -14,7 +14,6 @@ Public Module modSerialport
     Private WithEvents port As New System.IO.Ports.SerialPort
     Public ReadOnly Property modSerialport_isOpen As Boolean
         Get
-            ' port is Nothing after modSerialport_ReInitalize, so the null check is needed here.
             Return port IsNot Nothing AndAlso port.IsOpen
         End Get
     End Property
@@ -77,7 +76,8 @@ Public Module modSerialport
             While port.IsOpen
                 Application.DoEvents()
             End While
-            port = Nothing
+            port = New IO.Ports.SerialPort
+            modSerialport_InitPort(setup)
         Catch ex As Exception
         End Try
     End Sub
@@ -243,7 +243,8 @@ Public Module modSerialport
             Try
                 port.WriteLine(line)
             Catch ex As Exception
-                Stop
+                If Not wasOpen Then modSerialport_ClosePort()
+                Throw
             End Try
         End If
         ' Like the other send helpers, this opens the port on demand and leaves it in the open
@@ -314,6 +315,7 @@ Public Module modSerialport
             Do
                 Application.DoEvents()
                 If cancelCurrentAction Then
+                    If Not wasOpen Then modSerialport_ClosePort()
                     Throw New CancelExeption
                 End If
 
@@ -324,14 +326,14 @@ Public Module modSerialport
                 Dim index As Integer = 0
                 Do
                     index = data.IndexOf(vbNewLine)
-                    If index <= 0 Then Exit Do
+                    If index < 0 Then Exit Do
                     ' Mid is 1-based while IndexOf is 0-based, so index + 3 starts just after the
                     ' CRLF. For "AB\r\nC", IndexOf gives 2 and Mid(data, 5) leaves "C". Each line
                     ' end found counts as one received line.
                     data = Mid(data, index + 3)
                     lineCount -= 1
                     ' lastline detected or timeout reached
-                Loop Until index = 0
+                Loop
             Loop While (timeout_ms > GetTickCount) And Not (lineCount = 0)
             ' Any received data counts as success, even if fewer lines than requested arrived.
             modSerialport_SendReceiveCommand = Not (answer = String.Empty)
@@ -355,11 +357,11 @@ Public Module modSerialport
             Try
                 line(i) = sp.ReadLine
                 If cancelCurrentAction Then
-                    Return line
+                    Exit For
                 End If
             Catch ex As TimeoutException
                 If cancelCurrentAction Then
-                    Return line
+                    Exit For
                 End If
             Catch ex As Exception
                 Exit For
@@ -388,7 +390,10 @@ Public Module modSerialport
 
             Do
                 Application.DoEvents()
-                If cancelCurrentAction Then Exit Function
+                If cancelCurrentAction Then
+                    If Not wasOpen Then modSerialport_ClosePort()
+                    Exit Function
+                End If
                 ' datacollection
                 data = If(sp.BytesToRead > 0, sp.ReadExisting(), String.Empty) ' Mono's ReadExisting waits and throws when no byte is there
                 If data.Length > 0 Then
@@ -630,9 +635,9 @@ Public Module modSerialport
             ' Combinations are tried in the order of AUTOSETTING_BAURATES, then
             ' AUTOSETTING_SETTINGS, so earlier entries win.
             For Each buadrate In AUTOSETTING_BAURATES
-                ' The wait is 160000 divided by the module port's baud rate, so 9600 gives
-                ' CInt(16.67) = 17 ms.
-                limit = CInt(160000 / port.BaudRate)
+                ' The wait is 160000 divided by the baud rate tried, so 9600 gives CInt(16.67) =
+                ' 17 ms.
+                limit = CInt(160000 / CInt(buadrate))
                 sp.ReadTimeout = limit + 500 ' 1, 1st as tolerance
                 For Each parity In AUTOSETTING_SETTINGS
                     ' Any failure, such as a ReadLine timeout with no answer, just moves on to the

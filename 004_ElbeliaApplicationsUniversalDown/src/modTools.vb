@@ -88,7 +88,7 @@ Module modTools
         Dim expo As Integer
         Dim mant As String = Mid(pagFormat, 5, 10)
         If pagFormat(0) = "4"c Then
-            pagFormat = Mid(mant, 7, 2) & Mid(mant, 5, 2) & Mid(mant, 3, 2) & Mid(mant, 1, 2) & Mid(mant, 9, 2)
+            mant = Mid(mant, 7, 2) & Mid(mant, 5, 2) & Mid(mant, 3, 2) & Mid(mant, 1, 2) & Mid(mant, 9, 2)
             isLittleEndian = True
         End If
         Dim i As Integer
@@ -138,7 +138,7 @@ Module modTools
                 number = number / 2
             End While
 
-            While number < 0.05
+            While number < 0.5
                 expo = expo - 1
                 number = number * 2
             End While

@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.IO
 
 Module modWeb
-    Private Const webFilesLocation As String = "http://www.fw.example/download/Firmware"
+    Private Const webFilesLocation As String = "https://www.fw.example/download/Firmware"
     Private Const serachString As String = "href=""http://www.fw.example/download/Firmware/"
 
     Public Function modWeb_DownloadFile(ByVal fileType As String) As String
@@ -16,6 +16,8 @@ Module modWeb
         Dim response As WebResponse = request.GetResponse()
         Dim reader As StreamReader = New StreamReader(response.GetResponseStream)
         strContent = reader.ReadToEnd
+        reader.Close()
+        response.Close()
 
         Dim allLines() As String = Split(strContent, vbLf)
 

@@ -309,13 +309,13 @@ Public Class rx630
         Dim size As Integer = &H0S
         If modSerialport_ReadByte(size) = False Then
             VDialog.Show("Device Enquiry size no responce.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return daten
+            Return New List(Of Byte)
         End If
         daten.Add(CByte(size)) ' &HC0h
 
         If modSerialport_ReadBytes(daten, size, 200, 1) = False Then
             VDialog.Show("Device Enquiry answer not complete.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return daten
+            Return New List(Of Byte)
         End If
 
 
@@ -374,7 +374,7 @@ Public Class rx630
         ' Compare
         If data2 <> daten(daten.Count - 1) Then
             VDialog.Show("Device Enquiry CRC check failed.")
-            Return daten
+            Return New List(Of Byte)
         End If
 
         ' Daten ohne Checksumme zurückgeben

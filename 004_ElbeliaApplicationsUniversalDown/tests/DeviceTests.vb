@@ -38,6 +38,16 @@ Public Class DeviceTests
             Assert.True(balance.Got("BID"))
             Assert.True(balance.Got("DSID"))
         End Using
+        ' Modules whose ID query gets no answer still show their panels, and so do the others.
+        Using balance As New BalanceOnPty(EP & " --silent SIID,DSID")
+            RunProgram({},
+                Sub(main)
+                    Assert.Empty(NextTab(main, ElbeliaDeviceTyp.EP))
+                    Assert.True(main.DropDownPanel_Draftshield.Visible)
+                    Assert.True(main.DropDownPanel_SlideInModul.Visible)
+                    Assert.True(main.DropDownPanel_Language.Visible)
+                End Sub)
+        End Using
     End Sub
 
     <Fact>
@@ -145,9 +155,11 @@ Public Class DeviceTests
                 Sub(main)
                     WhenShown(Of frmInterface)(
                         Sub(dialog)
-                            dialog.TextBox_Input.Text = "BID"
-                            GetType(frmInterface).GetMethod("TextBox_Input_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog, {dialog.TextBox_Input, New KeyEventArgs(Keys.Enter)})
+                            TypeInto(dialog.TextBox_Input, "type BID", "key Return")
                             Assert.True(WaitFor(Function() dialog.TextBox_Output.Text.Contains("EP 2200")), "answer shown: " & dialog.TextBox_Output.Text)
+                            ' "&" and "(" are typed text, not the history keys Up and Down.
+                            TypeInto(dialog.TextBox_Input, "type A&(")
+                            Assert.True(WaitFor(Function() dialog.TextBox_Input.Text = "A&("), "typed: " & dialog.TextBox_Input.Text)
                             dialog.Button_Interface_Ok.PerformClick()
                         End Sub)
                     main.Button_Change.PerformClick()
@@ -155,28 +167,35 @@ Public Class DeviceTests
                     Assert.Equal("19200", main.Label_Device_Baudrate.Text)
                 End Sub)
             Assert.True(balance.Got("BID"))
+            Assert.False(balance.Got(""), "Enter sent the line a second time, empty")
         End Using
     End Sub
 
     <Fact>
     Public Sub CalibrationCorrectionReadsAndWritesTheRegister()
-        Using balance As New BalanceOnPty(EP & " --register KALKOR=" & modTools_DoubleToExtFloatString(1.5, False))
+        ' KALLE answers with the head 4000: a little-endian value.
+        Using balance As New BalanceOnPty(EP & " --register KALKOR=" & modTools_DoubleToExtFloatString(1.5, False) & " --register KALLE=4000" & modTools_DoubleToExtFloatString(1.5, True))
             UseBalancePort()
             RunProgram({},
                 Sub(main)
                     WhenShown(Of frmKalKorrektur)(
                         Sub(dialog)
-                            dialog.TextBox_Register.Text = "KALKOR"
-                            dialog.Button_Read.PerformClick()
-                            Assert.Equal(1.5, Double.Parse(dialog.TextBox_Value.Text), 6)
-                            dialog.TextBox_NewValue.Text = "1.25"
-                            dialog.Button_Write.PerformClick()
-                            Assert.Equal(1.25, Double.Parse(dialog.TextBox_Value.Text), 6)
+                            For Each register As String In {"KALKOR", "KALLE"}
+                                dialog.TextBox_Register.Text = register
+                                dialog.Button_Read.PerformClick()
+                                Assert.Equal(1.5, Double.Parse(dialog.TextBox_Value.Text), 6)
+                                For Each value As Double In {1.25, 0.3}
+                                    dialog.TextBox_NewValue.Text = value.ToString()
+                                    dialog.Button_Write.PerformClick()
+                                    Assert.Equal(value, Double.Parse(dialog.TextBox_Value.Text), 6)
+                                Next
+                            Next
                             dialog.Close()
                         End Sub)
                     main.ToolStripMenuItem_CalCor.PerformClick()
                 End Sub)
             Assert.True(balance.Got("KALKOR=" & modTools_DoubleToExtFloatString(1.25, False)))
+            Assert.True(balance.Got("KALLE=" & modTools_DoubleToExtFloatString(1.25, True)))
         End Using
     End Sub
 

@@ -109,6 +109,7 @@ Public Class DownloadTests
                     Dim messages As List(Of String) = Nothing
                     Assert.Equal(0, Download(main, ElbeliaDeviceTyp.XB, "processor_Binary", file, messages))
                     Assert.Contains(messages, Function(m) m.Contains("Preparing Failed"))
+                    Assert.Equal(600, modSerialport.sp.BaudRate)
                 End Sub)
         End Using
         Using balance As New BalanceOnPty("--name ""EP 2200"" --software A00-0107-03")
@@ -117,6 +118,28 @@ Public Class DownloadTests
                     Dim messages As List(Of String) = Nothing
                     Assert.Equal(0, Download(main, ElbeliaDeviceTyp.EP, "processor_Binary", file, messages, DialogResult.No))
                     Assert.Contains(messages, Function(m) m.Contains("For first time programming"))
+                End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Cancel51DuringTheBlocksPutsThePortBackOnTheStoredSetting()
+        Dim folder As String = NewFolder("download51Cancel")
+        Dim file As String = MakeFile(folder, "N01-0203-02.bin", 20000)
+        Using balance As New BalanceOnPty("--name XB --software N01-0203-01")
+            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",600,7,Even,One,None"
+            RunProgram({},
+                Sub(main)
+                    Dim cancel As New Windows.Forms.Timer With {.Interval = 100}
+                    AddHandler cancel.Tick, Sub()
+                                                If Not balance.Got("WFADDR 0 4E80") Then Return
+                                                cancel.Stop()
+                                                main.Button_Download_Start.PerformClick()
+                                            End Sub
+                    cancel.Start()
+                    Dim messages As List(Of String) = Nothing
+                    Assert.Equal(0, Download(main, ElbeliaDeviceTyp.XB, "processor_Binary", file, messages))
+                    Assert.Equal(600, modSerialport.sp.BaudRate)
                 End Sub)
         End Using
     End Sub
@@ -254,32 +277,60 @@ Public Class DownloadTests
         Return text.ToString()
     End Function
 
+    ''' <summary>
+    ''' An Advanced device with the RX630 processor chosen, the S-record file downloaded; returns the
+    ''' messages shown.
+    ''' </summary>
+    Private Shared Function DownloadRX630(ByVal file As String) As List(Of String)
+        Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,8,None,One,None"
+        Dim messages As List(Of String) = Nothing
+        RunProgram({},
+            Sub(main)
+                WhenShown(Of Form)(Sub(dialog)
+                                       Dim choice = dialog.Controls.OfType(Of CtrlBalanceTypSelection).Single()
+                                       choice.RadioButton_rx.Checked = True
+                                       dialog.AcceptButton.PerformClick()
+                                   End Sub, Function(f) f.Controls.OfType(Of CtrlBalanceTypSelection).Any())
+                Download(main, ElbeliaDeviceTyp.Advanced, "processor_Binary", file, messages)
+            End Sub)
+        Return messages
+    End Function
+
     <Fact>
     Public Sub RX630DownloadOfAnAdvancedDeviceProgramsTheSRecordBlocks()
         Dim folder As String = NewFolder("downloadRX")
-        Dim low(511) As Byte, high(127) As Byte
+        Dim lowest(255) As Byte, low(511) As Byte, high(127) As Byte
+        Call New Random(3).NextBytes(lowest)
         Call New Random(1).NextBytes(low)
         Call New Random(2).NextBytes(high)
         Dim file As String = Path.Combine(folder, "rx.mot")
-        IO.File.WriteAllText(file, SRecords(&HFFF80000UI, low) & SRecords(&HFFFFFF80UI, high) & "S70500000000FA" & vbCrLf)
+        IO.File.WriteAllText(file, SRecords(&H100000UI, lowest) & SRecords(&HFFF80000UI, low) & SRecords(&HFFFFFF80UI, high) & "S70500000000FA" & vbCrLf)
         Using balance As New BalanceOnPty("--name RX --software R00-0101-01 --bootloader rx630 --store " & folder)
-            Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,8,None,One,None"
-            RunProgram({},
-                Sub(main)
-                    WhenShown(Of Form)(Sub(dialog)
-                                           Dim choice = dialog.Controls.OfType(Of CtrlBalanceTypSelection).Single()
-                                           choice.RadioButton_rx.Checked = True
-                                           dialog.AcceptButton.PerformClick()
-                                       End Sub, Function(f) f.Controls.OfType(Of CtrlBalanceTypSelection).Any())
-                    Dim messages As List(Of String) = Nothing
-                    Download(main, ElbeliaDeviceTyp.Advanced, "processor_Binary", file, messages)
-                    Assert.Empty(messages)
-                End Sub)
+            Assert.Empty(DownloadRX630(file))
             Assert.True(balance.Got("RX 20"))
         End Using
         Dim flash As Byte() = IO.File.ReadAllBytes(Path.Combine(folder, "rx630.bin"))
-        Assert.Equal(low, flash.Take(512))
+        Assert.Equal(lowest, flash.Take(256))
+        Assert.Equal(low, flash.Skip(256).Take(512))
         Assert.Equal(high, flash.Skip(flash.Length - 128))
+    End Sub
+
+    <Fact>
+    Public Sub RX630RefusesAWrongEnquirySumAndABrokenFile()
+        Dim folder As String = NewFolder("downloadRXBad")
+        Dim data(255) As Byte
+        Dim file As String = Path.Combine(folder, "rx.mot")
+        IO.File.WriteAllText(file, SRecords(&HFFFFFE00UI, data))
+        Using balance As New BalanceOnPty("--name RX --software R00-0101-01 --bootloader rx630 --corrupt 1")
+            Assert.Contains(DownloadRX630(file), Function(m) m.Contains("Device Enquiry CRC check failed."))
+            Assert.False(balance.Got("RX 10"))
+        End Using
+        IO.File.WriteAllText(file, SRecords(&HFFFFFE00UI, data) & "S3 broken" & vbCrLf & SRecords(&HFFFFFF00UI, data) & "S70500000000FA" & vbCrLf)
+        Using balance As New BalanceOnPty("--name RX --software R00-0101-01 --bootloader rx630")
+            DownloadRX630(file)
+            Assert.True(balance.Got("RX 10"))
+            Assert.False(balance.Got("RX 50"))
+        End Using
     End Sub
 
     <Fact>

@@ -47,11 +47,16 @@ Public Class EepromWriterTests
                         Dim messages = AnswerDialogs(Sub() writer.Button_Store.PerformClick())
                         Assert.Equal({"Finished: Eeprom file successfully stored."}, messages)
                     Next
+                    Assert.True(File.Exists(Path.Combine(folder, "990011.p01")))
+                    ' With .p01 gone and .p02 there, the next backup is .p03.
+                    File.Move(Path.Combine(folder, "990011.p01"), Path.Combine(folder, "990011.p02"))
+                    AnswerDialogs(Sub() writer.Button_Store.PerformClick())
+                    Assert.True(File.Exists(Path.Combine(folder, "990011.p02")))
+                    Assert.True(File.Exists(Path.Combine(folder, "990011.p03")))
                 End Sub)
             Assert.True(balance.Got("TRANSFER3"))
             Assert.True(balance.Got("READE3C0"))
         End Using
-        Assert.True(File.Exists(Path.Combine(folder, "990011.p01")))
         Dim data As New EepromData
         Dim err As String = String.Empty
         Assert.True(data.ReadDataFromFile(Path.Combine(folder, "990011.pee"), err), err)

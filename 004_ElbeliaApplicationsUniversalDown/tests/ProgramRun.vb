@@ -88,6 +88,19 @@ Public Module ProgramRun
     End Sub
 
     ''' <summary>
+    ''' Clicks into the control and gives the X server the xdotool commands (keys typed as by a
+    ''' user), while the window keeps working.
+    ''' </summary>
+    Public Sub TypeInto(ByVal control As Control, ParamArray commands As String())
+        Dim at As Drawing.Point = control.PointToScreen(New Drawing.Point(5, 5))
+        For Each command As String In {String.Format("mousemove {0} {1} click 1", at.X, at.Y)}.Concat(commands)
+            Dim xdotool As Process = Process.Start("xdotool", command)
+            WaitFor(Function() xdotool.HasExited)
+            WaitFor(Function() False, 1)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Keeps the window working until condition holds, for at most the given seconds.
     ''' </summary>
     Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 10) As Boolean

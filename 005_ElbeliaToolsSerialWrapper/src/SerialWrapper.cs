@@ -437,9 +437,10 @@ namespace Elbelia.Tools.SerialWrapper
                 if (isConnected)
                 {
                     // Reopening runs in finally, so a port that was open before is open again
-                    // whether the new settings were taken or refused; a failure here overwrites
+                    // whether the new settings were taken or refused; only a failure here replaces
                     // error_message from the catch.
-                    this.OpenPort(out error_message);
+                    string open_message;
+                    if (!this.OpenPort(out open_message)) error_message = open_message;
                 }
             }
 
@@ -491,8 +492,12 @@ namespace Elbelia.Tools.SerialWrapper
 
             try
             {
-                // Values go straight onto the live port object without the allowed-value lists, so
-                // any value the port accepts and that opens once counts as valid here.
+                // A value outside the lists the setters take is refused here, so the port and the
+                // saved settings cannot differ; the rest must open once.
+                if (!SerialPort.GetPortNames().Contains(settings.name) || !BAUDRATE_POSSIBLE.Contains(settings.baudrate.ToString())
+                    || !DATABITS_POSSIBLE.Contains(settings.databits) || !PARITY_POSSIBLE.Contains(settings.parity)
+                    || !STOPBITS_POSSIBLE.Contains(settings.stopbits) || !HANDSHAKE_POSSIBLE.Contains(settings.handshake))
+                    return false;
                 _serialport.PortName = settings.name;
                 _serialport.BaudRate = settings.baudrate;
                 _serialport.DataBits = settings.databits;

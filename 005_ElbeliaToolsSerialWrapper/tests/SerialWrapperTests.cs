@@ -40,6 +40,17 @@ namespace Elbelia.Tools.SerialWrapper.Tests
             Assert.False(wrapper.AssignTInterfaceSettings(refused, out error));
             Assert.NotEmpty(error);
             Assert.Equal("9600", wrapper.Baudrate);
+
+            // A port that opens with values the setters do not take (14400 baud, 5 data bits).
+            using (new BalanceStandIn.Pty("/dev/ttyUSB5"))
+            {
+                var taken = new TInterfaceSetting("/dev/ttyUSB5", 19200, 8, Parity.None, StopBits.One, Handshake.None);
+                Assert.True(wrapper.AssignTInterfaceSettings(taken, out error), error);
+                refused = new TInterfaceSetting("/dev/ttyUSB5", 14400, 5, Parity.None, StopBits.One, Handshake.None);
+                Assert.False(wrapper.AssignTInterfaceSettings(refused, out error));
+                Assert.Equal("19200", wrapper.Baudrate);
+                Assert.Equal(8, wrapper.Databits);
+            }
         }
 
         [Fact]

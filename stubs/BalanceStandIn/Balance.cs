@@ -14,9 +14,10 @@ namespace BalanceStandIn
         const string Usage = "BalanceStandIn --link /dev/ttyUSB0 [--codes \"1 250 12345 0 40 00\"] [--name NAME] [--software CODE] [--serial NR]\n" +
             "  [--options draftshield,slidein,dryer,language] [--draftshield CODE] [--slidein CODE] [--dryer CODE]\n" +
             "  [--smartbox CODE] [--no-balance] [--cid TEXT] [--bid1|--bid2|--bid3 TEXT] [--state HEX]\n" +
-            "  [--eeprom-software CODE] [--register NAME=HEX10] [--language-version 3.07] [--languages A,B,,,]\n" +
+            "  [--eeprom-software CODE] [--register NAME=[HEAD4]HEX10] [--language-version 3.07] [--languages A,B,,,]\n" +
+            "  [--silent CMD,CMD]   (these commands get no answer at all)\n" +
             "  [--store DIR]   (images the program downloads are written there as NAME.bin)\n" +
-            "  [--corrupt 1]   (the first byte of each image is taken wrongly, as on a bad line)\n" +
+            "  [--corrupt 1]   (the first byte of each image is taken wrongly, and the RX630 enquiry sum, as on a bad line)\n" +
             "  [--bootloader c161|v850|rx630]   (what DOWNLOAD starts; else the 51 download)\n" +
             "  [--locked 1]   (WEEPW does not unlock: no EEPROM writes, no download mode)";
 
@@ -64,7 +65,7 @@ namespace BalanceStandIn
         {
             Console.Error.WriteLine("< " + line);
             string cmd = line.Trim();
-            if (cmd.Length == 0) return;
+            if (cmd.Length == 0 || Get("silent", "").Split(',').Contains(cmd)) return;
             bool balance = !Has("no-balance");
             bool known = true;
             if (cmd == "BID") { if (balance) Lines(BidLines); else known = false; }
@@ -112,7 +113,7 @@ namespace BalanceStandIn
                 Lines("WRITE OK");
             }
             else if (cmd == "#FLASH_P") smartboxFlash = Has("smartbox");
-            else if (cmd.StartsWith("F_SIZE 0") && smartboxFlash) Lines("P");
+            else if (cmd.StartsWith("F_SIZE ") && smartboxFlash) Lines("P");
             else if (cmd == "PROG_OK" && smartboxFlash) StartImage("smartbox", -1);
             else if (cmd == "N" || cmd == "OFF" || cmd == "ON") { }
             else if (cmd.StartsWith("WRITEE") && eepromUnlocked) WriteEeprom(cmd);
@@ -123,12 +124,13 @@ namespace BalanceStandIn
             else if (cmd == "P0")
             {
                 string value;
-                if (selectedRegister != null && registers.TryGetValue(selectedRegister, out value))
-                    Lines("0000" + new string(value.Select(h => (char)('@' + Convert.ToInt32(h.ToString(), 16))).ToArray()));
+                if (selectedRegister != null && registers.TryGetValue(selectedRegister, out value)) // the head's first digit 4 = little-endian
+                    Lines(value.Substring(0, value.Length - 10).PadLeft(4, '0') + new string(value.Substring(value.Length - 10).Select(h => (char)('@' + Convert.ToInt32(h.ToString(), 16))).ToArray()));
                 else Lines("      0.000 g");
                 selectedRegister = null;
             }
-            else if (cmd.Contains("=") && registers.ContainsKey(cmd.Split('=')[0])) registers[cmd.Split('=')[0]] = cmd.Split('=')[1];
+            else if (cmd.Contains("=") && registers.ContainsKey(cmd.Split('=')[0]))
+                registers[cmd.Split('=')[0]] = registers[cmd.Split('=')[0]].Substring(0, registers[cmd.Split('=')[0]].Length - 10) + cmd.Split('=')[1];
             else if (registers.ContainsKey(cmd)) selectedRegister = cmd;
             else if (cmd.StartsWith("LNGCLEARALL")) { for (int i = 0; i < 5; i++) Languages[i] = ""; }
             else if (cmd.StartsWith("LNGWRITE"))
@@ -184,7 +186,7 @@ namespace BalanceStandIn
                 case 0x55: answer(0xE6); break;
                 case 0x20:
                     var reply = new List<byte> { 0x30, 7, 1, 4, 0x38, 0x36, 0x33, 0x30, 0x52 };
-                    reply.Add((byte)(-reply.Sum(x => x) & 0xFF));
+                    reply.Add((byte)((-reply.Sum(x => x) & 0xFF) ^ (Has("corrupt") ? 1 : 0)));
                     output.Write(reply.ToArray());
                     break;
                 case 0x10: take(6); answer(6); break;

@@ -35,9 +35,9 @@ Namespace My
 
             For i As Integer = 0 To e.CommandLine.Count - 1
                 Dim arg As String = e.CommandLine(i)
-                If arg = "-mode" Then
+                If arg = "-mode" AndAlso i < e.CommandLine.Count - 1 Then
                     ' Consumes the value after -mode so the loop does not test it as a switch;
-                    ' -mode must be followed by a value.
+                    ' a -mode without a value after it is ignored.
                     i += 1
                     Dim mode As String = e.CommandLine(i)
                     ' Any other mode value is ignored.
