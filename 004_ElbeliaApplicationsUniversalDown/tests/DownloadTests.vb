@@ -56,6 +56,19 @@ Public Class DownloadTests
         Return main.ListView_DownloadTask.Items(0).ImageIndex
     End Function
 
+    ''' <summary>
+    ''' Presses Start again, which cancels the running download, once received holds.
+    ''' </summary>
+    Private Shared Sub CancelWhen(ByVal main As frmUniversalDownload, ByVal received As Func(Of Boolean))
+        Dim cancel As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler cancel.Tick, Sub()
+                                    If Not received() Then Return
+                                    cancel.Stop()
+                                    main.Button_Download_Start.PerformClick()
+                                End Sub
+        cancel.Start()
+    End Sub
+
     <Fact>
     Public Sub ProcessorDownload51SendsTheFileAndTheDeviceChecksumMatches()
         Dim folder As String = NewFolder("download51")
@@ -130,13 +143,7 @@ Public Class DownloadTests
             Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",600,7,Even,One,None"
             RunProgram({},
                 Sub(main)
-                    Dim cancel As New Windows.Forms.Timer With {.Interval = 100}
-                    AddHandler cancel.Tick, Sub()
-                                                If Not balance.Got("WFADDR 0 4E80") Then Return
-                                                cancel.Stop()
-                                                main.Button_Download_Start.PerformClick()
-                                            End Sub
-                    cancel.Start()
+                    CancelWhen(main, Function() balance.Got("WFADDR 0 4E80"))
                     Dim messages As List(Of String) = Nothing
                     Assert.Equal(0, Download(main, ElbeliaDeviceTyp.XB, "processor_Binary", file, messages))
                     Assert.Equal(600, modSerialport.sp.BaudRate)
@@ -187,13 +194,7 @@ Public Class DownloadTests
             Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting = BalanceOnPty.PORT & ",9600,7,Even,One,None"
             RunProgram({},
                 Sub(main)
-                    Dim cancel As New Windows.Forms.Timer With {.Interval = 100}
-                    AddHandler cancel.Tick, Sub()
-                                                If Not balance.Received.ToArray().Any(Function(l) l.StartsWith("STX")) Then Return
-                                                cancel.Stop()
-                                                main.Button_Download_Start.PerformClick()
-                                            End Sub
-                    cancel.Start()
+                    CancelWhen(main, Function() balance.Received.ToArray().Any(Function(l) l.StartsWith("STX")))
                     Dim messages As List(Of String) = Nothing
                     Assert.Equal(0, Download(main, ElbeliaDeviceTyp.EP, "processor_Binary", file, messages))
                 End Sub)

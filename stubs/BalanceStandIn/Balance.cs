@@ -43,7 +43,7 @@ namespace BalanceStandIn
             {
                 if (args[i] == "--no-balance") { settings["no-balance"] = "1"; i--; continue; }
                 string key = args[i].TrimStart('-'), value = args[i + 1];
-                if (key == "register") { var kv = value.Split('='); registers[kv[0]] = kv[1]; }
+                if (key == "register") { var kv = value.Split('='); registers[kv[0]] = kv[1].PadLeft(14, '0'); } // head 0000 unless given
                 else settings[key] = value;
             }
             foreach (var o in Get("options", "").Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries)) options.Add(o);
@@ -125,12 +125,12 @@ namespace BalanceStandIn
             {
                 string value;
                 if (selectedRegister != null && registers.TryGetValue(selectedRegister, out value)) // the head's first digit 4 = little-endian
-                    Lines(value.Substring(0, value.Length - 10).PadLeft(4, '0') + new string(value.Substring(value.Length - 10).Select(h => (char)('@' + Convert.ToInt32(h.ToString(), 16))).ToArray()));
+                    Lines(value.Substring(0, 4) + new string(value.Substring(4).Select(h => (char)('@' + Convert.ToInt32(h.ToString(), 16))).ToArray()));
                 else Lines("      0.000 g");
                 selectedRegister = null;
             }
             else if (cmd.Contains("=") && registers.ContainsKey(cmd.Split('=')[0]))
-                registers[cmd.Split('=')[0]] = registers[cmd.Split('=')[0]].Substring(0, registers[cmd.Split('=')[0]].Length - 10) + cmd.Split('=')[1];
+                registers[cmd.Split('=')[0]] = registers[cmd.Split('=')[0]].Substring(0, 4) + cmd.Split('=')[1];
             else if (registers.ContainsKey(cmd)) selectedRegister = cmd;
             else if (cmd.StartsWith("LNGCLEARALL")) { for (int i = 0; i < 5; i++) Languages[i] = ""; }
             else if (cmd.StartsWith("LNGWRITE"))
