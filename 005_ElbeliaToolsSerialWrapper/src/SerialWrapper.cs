@@ -11,7 +11,7 @@ namespace Elbelia.Tools.SerialWrapper
     public class SerialWrapper
     {
         /// <summary>
-        /// All object of type SerialPort.
+        /// The serial port this class wraps.
         /// </summary>
         private SerialPort _serialport;
 
@@ -57,9 +57,8 @@ namespace Elbelia.Tools.SerialWrapper
 
             // The result and message are thrown away, so invalid settings leave the port on the
             // saved values without telling the caller.
-            string error_message = null;
             // Apply configuration from object of type TInterfaceSetting.
-            this.AssignTInterfaceSettings(settings, out error_message);
+            this.AssignTInterfaceSettings(settings, out _);
         }
 
 
@@ -168,7 +167,7 @@ namespace Elbelia.Tools.SerialWrapper
             {
                 if (STOPBITS_POSSIBLE.Contains(value))
                 {
-                    // Set correction stopbits.
+                    // Set correct stopbits.
                     _serialport.StopBits = value;
                     Settings.Default.serialport_stobits = value.ToString();
                     Settings.Default.Save();
@@ -294,7 +293,7 @@ namespace Elbelia.Tools.SerialWrapper
         /// <summary>
         /// Read synchronous until a new line has been arrived.
         /// </summary>
-        /// <param name="line">Contain the readed line.</param>
+        /// <param name="line">Contain the line read.</param>
         /// <param name="timeout">Contain maximum time in ms for reading.</param>
         public void ReadLine(out string line, int timeout)
         {
@@ -343,7 +342,7 @@ namespace Elbelia.Tools.SerialWrapper
         }
 
         /// <summary>
-        /// Send synchroously a string per serial interface.
+        /// Send synchronously a string per serial interface.
         /// </summary>
         /// <param name="cmd">Contain the string.</param>
         public void SendLine(string cmd)
@@ -356,7 +355,7 @@ namespace Elbelia.Tools.SerialWrapper
             // Write string to output driver.
             _serialport.WriteLine(cmd);
 
-            // Send all content from ouput buffer.
+            // Send all content from output buffer.
             _serialport.BaseStream.Flush();
 
             // Wait until all bytes has been sent.
@@ -379,7 +378,6 @@ namespace Elbelia.Tools.SerialWrapper
             // Unlike the other methods this one does not check _serialport for null.
             _serialport.DiscardInBuffer();
             SendLine(cmd);
-            answer = String.Empty;
             ReadLine(out answer, readTimeout);
         }
 
@@ -454,11 +452,9 @@ namespace Elbelia.Tools.SerialWrapper
         public TInterfaceSetting GetTInterfaceSettings()
         {
             // Baudrate comes back as text and is converted again to build the setting.
-            TInterfaceSetting setting = new TInterfaceSetting(this.Port,
+            return new TInterfaceSetting(this.Port,
                 Convert.ToInt32(this.Baudrate), this.Databits,
                 this.Parity, this.Stopbits, this.Handshake);
-
-            return setting;
         }
 
         /// <summary>
@@ -505,7 +501,7 @@ namespace Elbelia.Tools.SerialWrapper
                 _serialport.StopBits = settings.stopbits;
                 _serialport.Handshake = settings.handshake;
 
-                // Open port to tesing.
+                // Open port for testing.
                 _serialport.Open();
                 _serialport.Close();
 
