@@ -25,7 +25,7 @@ Public Structure TInterfaceSetting
     End Sub
 
     ''' <summary>
-    ''' Read Settings from given Serialport ans copy them to new structure
+    ''' Read Settings from given Serialport and copy them to new structure
     ''' </summary>
     Public Shared Function CopyFromSerialport(ByVal sp As SerialPort) As TInterfaceSetting
         If sp Is Nothing Then Throw New ArgumentNullException("sp", "Serialport cannot be nothing.")
@@ -47,7 +47,7 @@ Public Structure TInterfaceSetting
         If name = Nothing Then Return False
 
         ' first, create an interface setting to use as revert setting, in case
-        ' an error appears during openingn the new port
+        ' an error appears during opening the new port
         Dim revertInterface As TInterfaceSetting = CopyFromSerialport(sp)
 
         ' make a copy of the serialport's isopen state, 
@@ -108,15 +108,13 @@ Public Structure TInterfaceSetting
     ''' A port name containing a comma gives more than six fields, so it cannot be read back.
     ''' </summary>
     Sub StoreToApplication(ByRef storeTo As String)
-        Dim formatstring As String = "{0},{1},{2},{3},{4},{5}"
-        Dim res As String = String.Format(formatstring, _
+        storeTo = String.Format("{0},{1},{2},{3},{4},{5}", _
             name, _
             baudrate.ToString, _
             databits.ToString, _
             parity.ToString, _
             stopbits.ToString, _
             handshake.ToString)
-        storeTo = res
     End Sub
 
     Public Shared Function Copy(ByVal settings As TInterfaceSetting) As TInterfaceSetting
@@ -127,8 +125,7 @@ Public Structure TInterfaceSetting
     ''' With And, every comparison runs, and a Nothing name throws.
     ''' </summary>
     Public Overrides Function Equals(ByVal obj As System.Object) As Boolean
-        Dim s As TInterfaceSetting, o As Object = obj
-        s = CType(o, TInterfaceSetting)
+        Dim s As TInterfaceSetting = CType(obj, TInterfaceSetting)
         Dim result As Boolean = True
         result = result And Me.name.Equals(s.name)
         result = result And Me.baudrate.Equals(s.baudrate)
@@ -140,8 +137,7 @@ Public Structure TInterfaceSetting
     End Function
 
     Public Overrides Function ToString() As String
-        Dim myString As String = name
-        ToString = myString
+        ToString = name
     End Function
 
 

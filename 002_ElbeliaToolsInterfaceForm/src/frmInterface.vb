@@ -45,7 +45,7 @@ Public Class frmInterface
 #Region "Interface Settings"
   Public Function GetPortNames_Sorted() As String()
     Dim res As String() = SerialPort.GetPortNames()
-    Array.Sort(res, New iPortSort)
+    Array.Sort(res, New PortNameComparer)
     Return res
   End Function
 
@@ -293,14 +293,14 @@ Public Class frmInterface
 
   Private Sub TextBox_Input_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox_Input.KeyPress
     'Write when 'ENTER' is pressed
-    Static iCurrentRoll As Integer = -1
+    Static historyIndex As Integer = -1
     ' Static locals keep their values across key presses. They are separate from those in the
     ' KeyDown handler.
-    Static sTempText As String = String.Empty
+    Static draftText As String = String.Empty
 
     Dim tb As TextBox = CType(sender, TextBox)
-    If iCurrentRoll < 0 Then
-      sTempText = tb.Text
+    If historyIndex < 0 Then
+      draftText = tb.Text
     End If
     ' A typed character such as "&" or "(" has the code of the Up or Down key, but is text.
     If Not Char.IsControl(e.KeyChar) Then Exit Sub
@@ -311,8 +311,8 @@ Public Class frmInterface
           tb.AutoCompleteCustomSource.Add(tb.Text)
 
           'add text to history
-          iCurrentRoll = 0
-          sTempText = String.Empty
+          historyIndex = 0
+          draftText = String.Empty
 
           If Not port.IsOpen Then port.Open()
           port.WriteLine(TextBox_Input.Text)
@@ -324,23 +324,23 @@ Public Class frmInterface
         End Try
 
       Case Keys.Up
-        If iCurrentRoll = -1 Then
-          iCurrentRoll = tb.AutoCompleteCustomSource.Count - 1
-        ElseIf iCurrentRoll = 0 Then
+        If historyIndex = -1 Then
+          historyIndex = tb.AutoCompleteCustomSource.Count - 1
+        ElseIf historyIndex = 0 Then
           Exit Sub
         Else
-          iCurrentRoll -= 1
+          historyIndex -= 1
         End If
-        tb.Text = tb.AutoCompleteCustomSource(iCurrentRoll)
+        tb.Text = tb.AutoCompleteCustomSource(historyIndex)
 
       Case Keys.Down
-        If iCurrentRoll = tb.AutoCompleteCustomSource.Count - 1 Then
-          tb.Text = sTempText
-          iCurrentRoll = -1
+        If historyIndex = tb.AutoCompleteCustomSource.Count - 1 Then
+          tb.Text = draftText
+          historyIndex = -1
           Exit Sub
         Else
-          iCurrentRoll += 1
-          tb.Text = tb.AutoCompleteCustomSource(iCurrentRoll)
+          historyIndex += 1
+          tb.Text = tb.AutoCompleteCustomSource(historyIndex)
         End If
 
     End Select
@@ -380,39 +380,39 @@ Public Class frmInterface
     End Try
   End Sub
 
-  Private isAsynchReadOn As Boolean = False
-  Private asyncReadThreat As System.Threading.Thread = Nothing
+  Private isAsyncReadOn As Boolean = False
+  Private asyncReadThread As System.Threading.Thread = Nothing
 
   Public Sub ReadAsync_Start(ByVal readFunction As dataReceived_delegate)
     If readFunction Is Nothing Then Exit Sub
 
-    asyncReadThreat = New System.Threading.Thread(AddressOf readAsync)
+    asyncReadThread = New System.Threading.Thread(AddressOf readAsync)
     ' Set before Start, or the loop would end at once.
-    isAsynchReadOn = True
+    isAsyncReadOn = True
     dataReceived_callback = readFunction
-    asyncReadThreat.Start()
+    asyncReadThread.Start()
   End Sub
 
   Public Sub ReadAsync_Stop()
     Try
-      isAsynchReadOn = False
+      isAsyncReadOn = False
       ' Waits at most the read timeout plus 50 ms (1000 + 50 = 1050 ms) for the loop to see the
       ' cleared flag.
-      asyncReadThreat.Join(PORT_READTIMEOUT + 50)
+      asyncReadThread.Join(PORT_READTIMEOUT + 50)
     Catch ex As ArgumentOutOfRangeException
-      asyncReadThreat.Abort()
+      asyncReadThread.Abort()
       Application.DoEvents()
     Catch ex As Exception
 
     Finally
       ' Cleared so the next ReadAsync_Start creates a fresh thread and callback.
-      asyncReadThreat = Nothing
+      asyncReadThread = Nothing
       dataReceived_callback = Nothing
     End Try
   End Sub
 
   Private Sub readAsync()
-    While isAsynchReadOn
+    While isAsyncReadOn
       Try
         Dim data As String = String.Empty
         ' The port may be closed here, so reading waits until it is open.
@@ -431,17 +431,17 @@ Public Class frmInterface
   Private Sub TextBox_Input_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox_Input.KeyDown
     'Write when 'ENTER' is pressed
     'Navigate History with UP and DOWN
-    Static iCurrentRoll As Integer = -1
-    Static sTempText As String = String.Empty
+    Static historyIndex As Integer = -1
+    Static draftText As String = String.Empty
 
     Dim tb As TextBox = CType(sender, TextBox)
     ' While not browsing (-1), the typed draft is kept so Down past the newest entry restores it.
-    If iCurrentRoll < 0 Then
-      sTempText = tb.Text
+    If historyIndex < 0 Then
+      draftText = tb.Text
     End If
 
     Select Case e.KeyCode
-      Case 13 'Enter
+      Case Keys.Enter
         ' Handled here: the key press of this Enter must not send the line again.
         e.SuppressKeyPress = True
         Try
@@ -452,8 +452,8 @@ Public Class frmInterface
           tb.AutoCompleteCustomSource.Add(tb.Text)
 
           'add text to history
-          iCurrentRoll = -1
-          sTempText = String.Empty
+          historyIndex = -1
+          draftText = String.Empty
 
           ' Reopens a port that failed to open or was closed. Any failure goes to the message
           ' below.
@@ -467,38 +467,38 @@ Public Class frmInterface
           VDialog.Show("Error while sending text.", "Communication Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
-      Case 38 'Up
+      Case Keys.Up
         ' Up from -1 starts at the newest entry and stops at the oldest (0).
-        If iCurrentRoll = -1 Then
-          iCurrentRoll = tb.AutoCompleteCustomSource.Count - 1
-        ElseIf iCurrentRoll = 0 Then
+        If historyIndex = -1 Then
+          historyIndex = tb.AutoCompleteCustomSource.Count - 1
+        ElseIf historyIndex = 0 Then
           Exit Sub
         Else
-          iCurrentRoll -= 1
+          historyIndex -= 1
         End If
         ' An empty history gives Count - 1 = -1, so there is nothing to show.
-        If iCurrentRoll = -1 Then Exit Sub
+        If historyIndex = -1 Then Exit Sub
 
-        tb.Text = tb.AutoCompleteCustomSource(iCurrentRoll)
+        tb.Text = tb.AutoCompleteCustomSource(historyIndex)
         tb.SelectedText = String.Empty
         ' A start past the end puts the caret after the last character.
         tb.SelectionStart = tb.Text.Length + 1
         ' Keeps the key from moving the caret after the text was replaced.
         e.Handled = True
 
-      Case 40 'Down
+      Case Keys.Down
         ' Down from the newest entry restores the draft and leaves browsing.
-        If iCurrentRoll = tb.AutoCompleteCustomSource.Count - 1 Then
-          tb.Text = sTempText
+        If historyIndex = tb.AutoCompleteCustomSource.Count - 1 Then
+          tb.Text = draftText
           tb.SelectionStart = tb.Text.Length + 1
-          iCurrentRoll = -1
+          historyIndex = -1
           e.Handled = True
           Exit Sub
         Else
-          If iCurrentRoll = -1 Then Exit Sub
+          If historyIndex = -1 Then Exit Sub
 
-          iCurrentRoll += 1
-          tb.Text = tb.AutoCompleteCustomSource(iCurrentRoll)
+          historyIndex += 1
+          tb.Text = tb.AutoCompleteCustomSource(historyIndex)
           tb.SelectionStart = tb.Text.Length + 1
           e.Handled = True
         End If
@@ -508,17 +508,17 @@ Public Class frmInterface
 
 #End Region
 
-  Public Class iPortSort
+  Public Class PortNameComparer
     Implements IComparer(Of String)
 
     Public Function Compare(x As String, y As String) As Integer Implements IComparer(Of String).Compare
       ' Compares by the number after the first three characters, so "COM9" sorts before "COM10" (9
       ' < 10), unlike plain string order. A name with no number there gives 0, and such names
       ' count as equal.
-      Dim x_Int As Double = Val(Mid(x, 4))
-      Dim y_Int As Double = Val(Mid(y, 4))
-      If x_Int = y_Int Then Return 0
-      If x_Int < y_Int Then Return -1
+      Dim xNumber As Double = Val(Mid(x, 4))
+      Dim yNumber As Double = Val(Mid(y, 4))
+      If xNumber = yNumber Then Return 0
+      If xNumber < yNumber Then Return -1
       Return 1
     End Function
   End Class

@@ -54,7 +54,7 @@ Public Class FrmInterfaceTests
     <Fact>
     Public Sub PortsSortByTheirNumber()
         Dim names As String() = {"COM10", "COM9", "COM2", "COM1"}
-        Array.Sort(names, New frmInterface.iPortSort)
+        Array.Sort(names, New frmInterface.PortNameComparer)
         Assert.Equal({"COM1", "COM2", "COM9", "COM10"}, names)
     End Sub
 
