@@ -39,13 +39,13 @@ Public Class EEWriter
 
 	Private Sub MenuItem_Interface_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem_Interface.Click
 		Dim dlg As New frmInterface
-		Dim tmp As New TInterfaceSetting(Me.port.Port, Val(Me.port.Baudrate), Me.port.Databits, Me.port.Parity, Me.port.Stopbits, Me.port.Handshake)
-		If dlg.ShowDialog(Me, tmp) = Windows.Forms.DialogResult.OK Then
+		Dim setting As New TInterfaceSetting(Me.port.Port, Val(Me.port.Baudrate), Me.port.Databits, Me.port.Parity, Me.port.Stopbits, Me.port.Handshake)
+		If dlg.ShowDialog(Me, setting) = Windows.Forms.DialogResult.OK Then
 			Dim err As String = String.Empty
 			' Kept so ResetTransferToDefault returns to the newly chosen settings rather than the
 			' ones given to ShowDialog, once the port took them.
-			If Me.port.AssignTInterfaceSettings(tmp, err) Then
-				Me.stored_port_settings = tmp
+			If Me.port.AssignTInterfaceSettings(setting, err) Then
+				Me.stored_port_settings = setting
 			Else
 				MessageBox.Show(err, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			End If
@@ -57,10 +57,10 @@ Public Class EEWriter
 #Region "Download"
 
 	Private Sub RadioButton_SelectFile_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton_SelectFile.CheckedChanged
-		Dim tmp As RadioButton = CType(sender, RadioButton)
-		Me.Panel_SelectFile.Enabled = tmp.Checked
+		Dim selectFile As RadioButton = CType(sender, RadioButton)
+		Me.Panel_SelectFile.Enabled = selectFile.Checked
 		' Enabled when the temporary source is chosen, or when a file has already been picked.
-		Me.Button_Download.Enabled = Not tmp.Checked Or Not Me.downloadFileInfo Is Nothing
+		Me.Button_Download.Enabled = Not selectFile.Checked Or Not Me.downloadFileInfo Is Nothing
 	End Sub
 
 
@@ -123,12 +123,12 @@ Public Class EEWriter
 #Region "Save"
 
 	Private Sub CheckBox_SaveLocal_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox_SaveLocal.CheckedChanged
-		Dim tmp As CheckBox = CType(sender, CheckBox)
-		Me.savePermanent.savePermanent = tmp.Checked
-		Me.Panel_SavePermanent.Enabled = tmp.Checked
+		Dim saveLocal As CheckBox = CType(sender, CheckBox)
+		Me.savePermanent.savePermanent = saveLocal.Checked
+		Me.Panel_SavePermanent.Enabled = saveLocal.Checked
 		Me.Label_SaveFileLocation.Text = Me.savePermanent.GetSaveFileText
 		' With permanent storage on, Store needs a chosen folder first.
-		Me.Button_Store.Enabled = Not tmp.Checked Or Not Me.savePermanent.location Is Nothing
+		Me.Button_Store.Enabled = Not saveLocal.Checked Or Not Me.savePermanent.location Is Nothing
 	End Sub
 
 	Private Sub Button_SaveFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_SaveFile.Click
@@ -190,7 +190,7 @@ Public Class EEWriter
 				error_message = String.Empty
 				Return False
 			End If
-			Me.isFastCommunication = Me.TestAndSetFastCommuncation(port, 3)
+			Me.isFastCommunication = Me.TestAndSetFastCommunication(port, 3)
 			Return True
 		Catch ex As System.ArgumentException
 			error_message = "Wrong serialport settings. Check communication and try again"
@@ -205,13 +205,13 @@ Public Class EEWriter
 	''' If the switch fails, the port gets its previous settings back so the session can go on at
 	''' normal speed.
 	''' </summary>
-	Private Function TestAndSetFastCommuncation(ByVal port As Elbelia.Tools.SerialWrapper.SerialWrapper, ByVal mode As Integer) As Boolean
+	Private Function TestAndSetFastCommunication(ByVal port As Elbelia.Tools.SerialWrapper.SerialWrapper, ByVal mode As Integer) As Boolean
 		Dim setting As TInterfaceSetting = port.GetTInterfaceSettings
 		Dim fast_setting As New TInterfaceSetting
 		If Not GetTransferModeToSettings(mode, fast_setting) Then
 			Return False
 		End If
-		If Not ApplyTranserModeToPort(port, mode, fast_setting) Then
+		If Not ApplyTransferModeToPort(port, mode, fast_setting) Then
 			Dim err As String = String.Empty
 			' The device may have switched: TRANSFER0 at the fast rate takes it back as well.
 			port.SendLine("TRANSFER0")
@@ -262,7 +262,7 @@ Public Class EEWriter
 	''' probed with BID1 up to 4 times, each with a 500 ms timeout. It succeeds only if a reply
 	''' longer than 5 characters comes back.
 	''' </summary>
-	Private Function ApplyTranserModeToPort(ByRef port As Elbelia.Tools.SerialWrapper.SerialWrapper, ByVal mode As Integer, ByVal settings As TInterfaceSetting) As Boolean
+	Private Function ApplyTransferModeToPort(ByRef port As Elbelia.Tools.SerialWrapper.SerialWrapper, ByVal mode As Integer, ByVal settings As TInterfaceSetting) As Boolean
 		Dim err As String = String.Empty
 		Try
 			port.SendLine(vbCrLf)
@@ -296,7 +296,7 @@ Public Class EEWriter
 	Private Function StoreDataFileFromEeprom(ByVal file As EepromData, ByRef error_message As String) As Boolean
 		Try
 			Dim dir As DirectoryInfo = Nothing
-			If Not GetDownloadDirecory(dir, error_message) Then
+			If Not GetDownloadDirectory(dir, error_message) Then
 				Return False
 			End If
 			Dim filename As String = InitDataStoreFile(file.Bid.DeviceSeriesNumber, dir)
@@ -309,15 +309,15 @@ Public Class EEWriter
 
 	''' <summary>Init target file to be written to. If target file does not exist, no actions are taken. If it does exist a backup is made</summary>
 	''' <returns>path and filename of target file</returns>
-	Private Function InitDataStoreFile(ByVal name_without_extention As String, ByVal dir As DirectoryInfo) As String
+	Private Function InitDataStoreFile(ByVal name_without_extension As String, ByVal dir As DirectoryInfo) As String
 		' Before an existing .pee is replaced, it is copied to .pNN. NN is one above the highest
 		' backup number of the same name.
-		Dim file As New System.IO.FileInfo(dir.FullName & "\" & name_without_extention & ".pee")
+		Dim file As New System.IO.FileInfo(dir.FullName & "\" & name_without_extension & ".pee")
 		If file.Exists Then
 			' Example: only "X.pee" exists, so i is 1 and the backup is "X.p01". The next store
 			' finds "X.pee" and "X.p01", so i is 2 and the backup is "X.p02".
-			Dim i As Integer = Me.GetHighestIndex(dir, name_without_extention)
-			file.CopyTo(dir.FullName & "\" & name_without_extention & ".p" & i.ToString("d2"), True)
+			Dim i As Integer = Me.GetHighestIndex(dir, name_without_extension)
+			file.CopyTo(dir.FullName & "\" & name_without_extension & ".p" & i.ToString("d2"), True)
 			file.Delete()
 		End If
 		Return file.FullName
@@ -360,7 +360,7 @@ Public Class EEWriter
 
 #Region "Helper"
 
-	Private Function GetDownloadDirecory(ByRef dir As DirectoryInfo, ByRef error_message As String) As Boolean
+	Private Function GetDownloadDirectory(ByRef dir As DirectoryInfo, ByRef error_message As String) As Boolean
 		' Visible is false while GroupBox_SavePermanent is hidden, so outside intern mode the
 		' temporary location is always used.
 		If Me.Panel_SavePermanent.Visible AndAlso Me.CheckBox_SaveLocal.Checked Then

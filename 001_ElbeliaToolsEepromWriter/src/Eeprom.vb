@@ -151,7 +151,7 @@ Public Class Eeprom
     For address As Integer = 0 To EEPROM_SIZE - 1 Step 64
       ' Each pass dequeues one line, so 16 lines must be queued. After a write the queue is
       ' consumed and has to be refilled before writing again.
-      Dim line As String = data.EnqueueDataLine()
+      Dim line As String = data.DequeueDataLine()
       If Not WriteEepromDataLine(address, line) Then
         error_message = "Transfer error."
         updateevent.inProgress = False
@@ -209,8 +209,7 @@ Public Class Eeprom
     ' The reply carries the data followed by a 2-character checksum. Only the data part is
     ' compared, so the checksum is not checked here.
     answer = Strings.Left(answer, line.Length)
-    Dim result As Boolean = line.Equals(answer)
-    Return result
+    Return line.Equals(answer)
   End Function
 
 #End Region

@@ -17,7 +17,7 @@ Public Class EepromData
   Dim _balanceId As BID
 #End Region
 
-#Region "Propertys"
+#Region "Properties"
   ''' <summary>
   ''' contains the bid
   ''' </summary>
@@ -145,16 +145,10 @@ Public Class EepromData
   ''' </summary>
   ''' <param name="bid">bid to convert</param>
   Public Function ConvertBID2EEpromString(ByVal bid As BID) As String
-    Dim bid_next As String = String.Empty
-
-    With Me
-      bid_next = .FormatStringToLength16(bid.DeviceCodes.ToString()) + _
-                 .FormatStringToLength16(bid.DeviceName) + _
-                 .FormatStringToLength16(bid.DeviceSoftware) + _
-                 .FormatStringToLength16(bid.DeviceSeriesNumber)
-    End With
-
-    Return bid_next
+    Return FormatStringToLength16(bid.DeviceCodes.ToString()) + _
+           FormatStringToLength16(bid.DeviceName) + _
+           FormatStringToLength16(bid.DeviceSoftware) + _
+           FormatStringToLength16(bid.DeviceSeriesNumber)
   End Function
 
   ''' <summary>
@@ -189,14 +183,14 @@ Public Class EepromData
   ''' <summary>
   ''' Dequeues to first eepromstring. Transforms it into hex string
   ''' </summary>
-  Public Function EnqueueDataLine() As String
-    ' Despite the name, this dequeues. 64 bytes become 128 lowercase hex characters.
+  Public Function DequeueDataLine() As String
+    ' 64 bytes become 128 lowercase hex characters.
     Dim current As EepromString = Me.data.Dequeue
-    Dim next_line As String = String.Empty
+    Dim hex_line As String = String.Empty
     For Each dt As Byte In current.GetData
-      next_line = next_line + Byte2EepromString(dt)
+      hex_line = hex_line + Byte2EepromString(dt)
     Next
-    Return next_line
+    Return hex_line
   End Function
 
   ''' <summary>
@@ -289,12 +283,9 @@ StartReading:
   ''' <param name="error_message">reference to error message if failture happens</param>
   ''' <returns>true if reading was successfull</returns>
   Private Function ReadBidDataFromStream(ByRef stream As StreamReader, ByRef error_message As String) As Boolean
-    Dim bid_strings(3) As String
-    Dim tmp_cnt As Integer = 0
-
-    Dim all_next As String = stream.ReadToEnd()
+    Dim all_text As String = stream.ReadToEnd()
     ' NUL padding and line breaks both separate fields. Fields after the fourth are ignored.
-    bid_strings = all_next.Split({Chr(0), Chr(10), Chr(13)}, StringSplitOptions.RemoveEmptyEntries)
+    Dim bid_strings() As String = all_text.Split({Chr(0), Chr(10), Chr(13)}, StringSplitOptions.RemoveEmptyEntries)
     If bid_strings.Length < 4 Then
       error_message = "Could not decode BID from Stream."
       Return False

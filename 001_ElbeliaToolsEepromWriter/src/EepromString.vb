@@ -13,8 +13,8 @@ Public Structure EepromString
     ' Every two hex characters become one byte, so "0A1F" gives {10, 31}. An odd length leaves one
     ' character for the last pair, and EepromString2Byte cannot read it.
     data = New List(Of Byte)(device_data.Length / 2)
-    For tmp_val As Integer = 0 To device_data.Length - 1 Step 2
-      data.Add(EepromData.EepromString2Byte(Mid(device_data, tmp_val + 1, 2)))
+    For position As Integer = 0 To device_data.Length - 1 Step 2
+      data.Add(EepromData.EepromString2Byte(Mid(device_data, position + 1, 2)))
     Next
     check_sum = CalculateChecksum(data.ToArray)
   End Sub

@@ -64,7 +64,7 @@ Public Class EepromDataTests
         Dim wrong As String = (CInt("&H" & Checksum(Line(0))) Xor 1).ToString("X2")
         Assert.False(data.QueueDataLine(Line(0), wrong))
         Assert.True(data.QueueDataLine(Line(0), Checksum(Line(0))))
-        Assert.Equal(Line(0).ToLower(), data.EnqueueDataLine())
+        Assert.Equal(Line(0).ToLower(), data.DequeueDataLine())
     End Sub
 
     <Fact>
@@ -82,7 +82,7 @@ Public Class EepromDataTests
         Assert.Equal("990011", back.Bid.DeviceSeriesNumber)
         Assert.Equal(TDeviceTyp.Standart, back.DeviceTyp)
         For block As Integer = 0 To 15
-            Assert.Equal(Line(block * 64).ToLower(), back.EnqueueDataLine())
+            Assert.Equal(Line(block * 64).ToLower(), back.DequeueDataLine())
         Next
 
         ' Saved a second time, with a name of 16 characters: the data is still there, and the
@@ -108,7 +108,7 @@ Public Class EepromDataTests
         Dim back As New EepromData
         Assert.True(back.ReadDataFromFile(path, err))
         Assert.Equal("EP 2200", back.Bid.DeviceName)
-        Assert.Equal(Line(0).ToLower(), back.EnqueueDataLine())
+        Assert.Equal(Line(0).ToLower(), back.DequeueDataLine())
 
         header = Text.Encoding.ASCII.GetBytes(" A header line that is much too long for an eeprom file" & vbCrLf)
         File.WriteAllBytes(path, header.Concat(body).ToArray())
