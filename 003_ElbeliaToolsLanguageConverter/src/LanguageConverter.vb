@@ -163,8 +163,6 @@ Public Class LanguageConverter
 
     Private Sub LanguageConverter_DragEnter(ByVal sender As Object, ByVal e As DragEventArgs) Handles Me.DragEnter
         Dim files() As String
-        Dim fileExt() As String
-        Dim retFile As String = String.Empty
 
         ' Only do the copy when a file is being dropped.   
         ' For all other contents being dropped (text, pictures (?), ...) don´t allow droping
@@ -180,9 +178,7 @@ Public Class LanguageConverter
             ' extension is tested in any case, e.g. "C:\t\lang.XLS" gives ".xls"; ".xlsx" also
             ' matches, since Contains is used.
             For Each file As String In files
-                fileExt = file.Split(New Char() {"."c}, StringSplitOptions.RemoveEmptyEntries)
-
-                If (Path.GetExtension(file).ToLower().Contains("xls")) Then
+                    If (Path.GetExtension(file).ToLower().Contains("xls")) Then
                     e.Effect = DragDropEffects.Copy
                 End If
             Next
@@ -191,7 +187,6 @@ Public Class LanguageConverter
 
     Private Sub LanguageConverter_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles Me.DragDrop
         Dim files() As String
-        Dim fileExt() As String
         Dim retFile As String = String.Empty
 
         If Not e.Data.GetDataPresent(DataFormats.FileDrop) Then
@@ -207,8 +202,6 @@ Public Class LanguageConverter
 
         ' When several matching files are dropped, the last one wins.
         For Each file As String In files
-            fileExt = file.Split(New Char() {"."c}, StringSplitOptions.RemoveEmptyEntries)
-
             If (Path.GetExtension(file).ToLower().Contains("xls")) Then
                 retFile = file
             End If

@@ -11,7 +11,7 @@ Public Module modLanguageConvert
     Private Const LANGUAGE_HEADER_END As String = "G6"
     Private Const LANGUAGE_START_ROW As Integer = 7
     Private Const LANGUAGE_START_COLUMN As String = "A"
-    Private Const LANGUAGE_END_COLUNM As String = "G"
+    Private Const LANGUAGE_END_COLUMN As String = "G"
     Private Const EMPTYREAD_FOR_FILEEND As Integer = 4
 
     ''' <summary>
@@ -81,7 +81,7 @@ Public Module modLanguageConvert
             Dim emptyRows As Integer = 0
             Dim row As Integer = LANGUAGE_START_ROW
             Do While emptyRows < EMPTYREAD_FOR_FILEEND
-                Dim cells As String() = reader.GetRowData(row, LANGUAGE_START_COLUMN, LANGUAGE_END_COLUNM)
+                Dim cells As String() = reader.GetRowData(row, LANGUAGE_START_COLUMN, LANGUAGE_END_COLUMN)
                 table.Rows.Add(cells)
                 emptyRows = If(String.Join(String.Empty, cells) = String.Empty, emptyRows + 1, 0)
                 row += 1
