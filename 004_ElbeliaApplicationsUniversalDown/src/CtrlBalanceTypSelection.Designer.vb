@@ -22,7 +22,7 @@ Partial Class CtrlBalanceTypSelection
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.TabControl_Seletion = New System.Windows.Forms.TabControl()
+        Me.TabControl_Selection = New System.Windows.Forms.TabControl()
         Me.TabPage_Processor = New System.Windows.Forms.TabPage()
         Me.SplitContainer_Processor = New System.Windows.Forms.SplitContainer()
         Me.GroupBox_SelectProcessor = New System.Windows.Forms.GroupBox()
@@ -49,7 +49,7 @@ Partial Class CtrlBalanceTypSelection
         Me.Panel_Draftshield = New System.Windows.Forms.Panel()
         Me.CheckBox_Draftshield = New System.Windows.Forms.CheckBox()
         Me.Label_Draftshield = New System.Windows.Forms.Label()
-        Me.TabControl_Seletion.SuspendLayout()
+        Me.TabControl_Selection.SuspendLayout()
         Me.TabPage_Processor.SuspendLayout()
         CType(Me.SplitContainer_Processor, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SplitContainer_Processor.Panel1.SuspendLayout()
@@ -65,20 +65,20 @@ Partial Class CtrlBalanceTypSelection
         Me.Panel_Draftshield.SuspendLayout()
         Me.SuspendLayout()
         '
-        'TabControl_Seletion
+        'TabControl_Selection
         '
-        Me.TabControl_Seletion.Controls.Add(Me.TabPage_Processor)
-        Me.TabControl_Seletion.Controls.Add(Me.TabPage_Options)
-        Me.TabControl_Seletion.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.TabControl_Seletion.HotTrack = True
-        Me.TabControl_Seletion.ItemSize = New System.Drawing.Size(92, 18)
-        Me.TabControl_Seletion.Location = New System.Drawing.Point(0, 0)
-        Me.TabControl_Seletion.Margin = New System.Windows.Forms.Padding(0)
-        Me.TabControl_Seletion.Name = "TabControl_Seletion"
-        Me.TabControl_Seletion.SelectedIndex = 0
-        Me.TabControl_Seletion.Size = New System.Drawing.Size(197, 280)
-        Me.TabControl_Seletion.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
-        Me.TabControl_Seletion.TabIndex = 0
+        Me.TabControl_Selection.Controls.Add(Me.TabPage_Processor)
+        Me.TabControl_Selection.Controls.Add(Me.TabPage_Options)
+        Me.TabControl_Selection.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl_Selection.HotTrack = True
+        Me.TabControl_Selection.ItemSize = New System.Drawing.Size(92, 18)
+        Me.TabControl_Selection.Location = New System.Drawing.Point(0, 0)
+        Me.TabControl_Selection.Margin = New System.Windows.Forms.Padding(0)
+        Me.TabControl_Selection.Name = "TabControl_Selection"
+        Me.TabControl_Selection.SelectedIndex = 0
+        Me.TabControl_Selection.Size = New System.Drawing.Size(197, 280)
+        Me.TabControl_Selection.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
+        Me.TabControl_Selection.TabIndex = 0
         '
         'TabPage_Processor
         '
@@ -387,10 +387,10 @@ Partial Class CtrlBalanceTypSelection
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
-        Me.Controls.Add(Me.TabControl_Seletion)
+        Me.Controls.Add(Me.TabControl_Selection)
         Me.Name = "CtrlBalanceTypSelection"
         Me.Size = New System.Drawing.Size(197, 280)
-        Me.TabControl_Seletion.ResumeLayout(False)
+        Me.TabControl_Selection.ResumeLayout(False)
         Me.TabPage_Processor.ResumeLayout(False)
         Me.SplitContainer_Processor.Panel1.ResumeLayout(False)
         Me.SplitContainer_Processor.Panel2.ResumeLayout(False)
@@ -414,7 +414,7 @@ Partial Class CtrlBalanceTypSelection
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents TabControl_Seletion As System.Windows.Forms.TabControl
+    Friend WithEvents TabControl_Selection As System.Windows.Forms.TabControl
     Friend WithEvents TabPage_Processor As System.Windows.Forms.TabPage
     Friend WithEvents TabPage_Options As System.Windows.Forms.TabPage
     Friend WithEvents SplitContainer_Processor As System.Windows.Forms.SplitContainer

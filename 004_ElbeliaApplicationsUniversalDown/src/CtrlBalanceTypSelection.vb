@@ -13,7 +13,7 @@ Public Class CtrlBalanceTypSelection
          My.Resources.CTRL_BALACE_TYPE_INFO_161, My.Resources.CTRL_BALANCE_TYPE_INFO_RX}
 
 #Region "Properties"
-    Public ReadOnly Property optionsSeleted() As TDeviceOptions
+    Public ReadOnly Property optionsSelected() As TDeviceOptions
         Get
             Return deviceOptions
         End Get
@@ -33,7 +33,7 @@ Public Class CtrlBalanceTypSelection
         End Get
     End Property
 
-    Public ReadOnly Property processorSeleted() As TProcessor
+    Public ReadOnly Property processorSelected() As TProcessor
         Get
             Return deviceProcessorTyp
         End Get
@@ -70,7 +70,7 @@ Public Class CtrlBalanceTypSelection
         End Select
     End Sub
     Private Sub Update_Processor_Info()
-        Me.Label_ProcessorText.Text = processorInfoText(processorSeleted)
+        Me.Label_ProcessorText.Text = processorInfoText(processorSelected)
     End Sub
 #End Region
 

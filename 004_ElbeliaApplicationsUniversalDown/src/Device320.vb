@@ -54,10 +54,10 @@ Public Class Device320
 			response = modDownload_51.modDownload_51_ReadSoftwareFromEeprom()
 		End If
 
-		' An empty answer keeps the previous software code and leaves deviceAnswerd unchanged.
+		' An empty answer keeps the previous software code and leaves deviceAnswered unchanged.
 		If response = String.Empty Then Return
 
-		deviceAnswerd = True
+		deviceAnswered = True
 		currentSoftwareCode = response
 		deviceOptions = TDeviceOptions.NONE
 	End Sub
@@ -148,7 +148,7 @@ Public Class Device320
 			' Reset changes to serialportsettings when no balance was found
 			If balanceVersion = String.Empty Then modSerialport_ChangeSettings(tmpIFSetting, TPortChangeOptions.Restore)
 
-		Catch ocEx As CancelExeption
+		Catch ocEx As CancelException
 			Return 0
 
 		Catch ex As Exception
@@ -173,7 +173,7 @@ Public Class Device320
 		If selectedDevice.Equals(smartboxConnected) Then
 			' The software code is stored only when the connected balance matches.
 			currentSoftwareCode = balanceVersion
-			deviceAnswerd = True
+			deviceAnswered = True
 
 			Return 1
 		Else

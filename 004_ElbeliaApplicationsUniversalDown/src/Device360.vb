@@ -52,7 +52,7 @@ Public Class Device360
         End Get
     End Property
 
-    Private slidInModul As New modOptions.TSlideInModul
+    Private slideInModul As New modOptions.TSlideInModul
     Private draftshieldModul As New TDraftshieldModul
     Private heatingModul As New TDryerUnitModul
 
@@ -131,7 +131,7 @@ Public Class Device360
                     bid = response
                 End If
             End If
-        Catch e As CancelExeption
+        Catch e As CancelException
             ' A cancel returns without touching message.
             Return Nothing
         Catch ex As Exception
@@ -177,15 +177,15 @@ Public Class Device360
         Dim bidResponse As String() = modSerialport_GetBID()
         'serial number und BID müssen ausgelesen werden.
         If bidResponse.Length > 3 Then
-            Me.serialNubmer = Val(bidResponse(3))
+            Me.serialNumber = Val(bidResponse(3))
             Me.currentSoftwareCode = bidResponse(2)
-            Me.deviceAnswerd = True
+            Me.deviceAnswered = True
         Else
-            Me.serialNubmer = -1 'No Balance connected
+            Me.serialNumber = -1 'No Balance connected
             ' Falling back to the default code keeps the file filter and the online lookup
             ' supplied with a prefix when no device answered.
             Me.currentSoftwareCode = processor_DefaultsoftwareCode
-            Me.deviceAnswerd = False
+            Me.deviceAnswered = False
         End If
 
         Me.UpdateOptionsInfo()
@@ -203,12 +203,12 @@ Public Class Device360
                 info = info Or Me.draftshieldModul.Update_Info
             End If
             If Me.deviceOptions.HasFlag(TDeviceOptions.SLIDEIN) Then
-                info = info Or Me.slidInModul.Update_Info
+                info = info Or Me.slideInModul.Update_Info
             End If
             If Me.deviceOptions.HasFlag(TDeviceOptions.LANGUAGE) Then
-                ' The language query gets deviceAnswerd, so it always follows the BID read done
+                ' The language query gets deviceAnswered, so it always follows the BID read done
                 ' just before.
-                info = info Or modOptions_UpdateLanguageInfo(Me.deviceAnswerd)
+                info = info Or modOptions_UpdateLanguageInfo(Me.deviceAnswered)
             End If
             If Me.deviceOptions.HasFlag(TDeviceOptions.DRYERUNIT) Then
                 info = info Or Me.heatingModul.Update_Info
@@ -273,7 +273,7 @@ Public Class Device360
         ' Nothing.
         Select Case deviceOption
             Case TDeviceOptions.DRAFTSHIELD : file = draftshieldModul.GetFilename(AddressOf Me.isValidDraftshieldFile)
-            Case TDeviceOptions.SLIDEIN : file = slidInModul.GetFileName(AddressOf Me.isValidSlideInModulFile)
+            Case TDeviceOptions.SLIDEIN : file = slideInModul.GetFileName(AddressOf Me.isValidSlideInModulFile)
             ' Language files are picked without a compatibility callback.
             Case TDeviceOptions.LANGUAGE : file = modOptions.modOptions_GetLanguageFilename()
             Case TDeviceOptions.DRYERUNIT : file = heatingModul.GetFilename(AddressOf Me.isValidHeatingUnitFile)
@@ -288,7 +288,7 @@ Public Class Device360
         ' returns Nothing.
         Select Case deviceOption
             Case TDeviceOptions.DRAFTSHIELD : selectedDeviceSoftware = Left(draftshieldModul.currentSoftware, 8)
-            Case TDeviceOptions.SLIDEIN : selectedDeviceSoftware = Left(slidInModul.currentSoftware, 8)
+            Case TDeviceOptions.SLIDEIN : selectedDeviceSoftware = Left(slideInModul.currentSoftware, 8)
             Case TDeviceOptions.DRYERUNIT : selectedDeviceSoftware = Left(heatingModul.currentSoftware, 8)
         End Select
         If selectedDeviceSoftware = String.Empty Then Return Nothing
@@ -313,14 +313,14 @@ Public Class Device360
 #Region "Slidein"
 
     Public Function isValidSlideInModulFile(ByVal filename As String) As Boolean
-        Return isCompatible(Left(slidInModul.currentSoftware, 3), filename)
+        Return isCompatible(Left(slideInModul.currentSoftware, 3), filename)
     End Function
 
     Public Overrides Sub DownloadSlideInModul(ByVal data As Object, ByVal file As Object)
         Dim bFile As BinaryFile = DirectCast(file, BinaryFile)
         Dim frequency As TSlideinFrequency = TSlideinFrequency.MHZ_10
         ' Only the UsbHost_Neu slide-in is loaded at 20 MHz.
-        If slidInModul.Typ = modOptions.TSlideInTyp.UsbHost_Neu Then
+        If slideInModul.Typ = modOptions.TSlideInTyp.UsbHost_Neu Then
             frequency = TSlideinFrequency.MHZ_20
         End If
         modDownload_Download78K(TExtention.SLIDEIN, bFile, frequency)

@@ -143,7 +143,7 @@ Public Class Device490
             If devicename = String.Empty Then
                 modSerialport_ChangeSettings(newsetting, TPortChangeOptions.Restore)
             End If
-        Catch e As CancelExeption
+        Catch e As CancelException
             ' Cancel returns 0 without a dialog.
             Return 0
         Catch ex As Exception
@@ -169,7 +169,7 @@ success:
         ' Equals is true for any Device490, so every IBK, ITK or ISK name is accepted and stored.
         If Me.Equals(ret) Then
             Me.currentSoftwareCode = devicename
-            Me.deviceAnswerd = True
+            Me.deviceAnswered = True
             Return 1
         Else
             ' The message names modDeclaration.selectedDevice, not this instance.

@@ -81,15 +81,15 @@ Public Class Dryer
 
     ''' <summary>
     ''' Returns 0 when no device is found, the port fails or the user cancels. Returns 1 when
-    ''' the expected type answered; only then are currentSoftwareCode and deviceAnswerd set.
+    ''' the expected type answered; only then are currentSoftwareCode and deviceAnswered set.
     ''' Returns 2 when a Smartbox or a device of another type is found.
     ''' </summary>
     Public Function VerifyConnectedBalance() As Integer
 
         ' Instance to store Dryer Info
-        Dim info, info2 As String
+        Dim info, softwareCode As String
         info = String.Empty
-        info2 = String.Empty
+        softwareCode = String.Empty
 
         ' Check Dryer when Interface set to normal mode
         ' Check if Smartbox is connected
@@ -104,12 +104,12 @@ Public Class Dryer
             If modSerialport_SendReceiveCommand("BID", info, 2000, 3) Then
                 If info.Length > 10 Then
                     Dim tmp As String() = info.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries)
-                    info2 = tmp(2)
+                    softwareCode = tmp(2)
                 End If
             ElseIf modSerialport_SendReceiveCommand("#BID", info, 2000, 3) Then
                 If info(0) = "#" Then
                     Dim tmp As String() = info.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries)
-                    info2 = Mid(tmp(2), 2)
+                    softwareCode = Mid(tmp(2), 2)
                 Else
                     If info.Length > 10 Then
                         smartbox_connected = True
@@ -122,11 +122,11 @@ Public Class Dryer
                 Dim info_setting = New InterfaceForm.TInterfaceSetting(sp.PortName, 19200, 8, IO.Ports.Parity.None, IO.Ports.StopBits.One, IO.Ports.Handshake.None)
                 modSerialport_ChangeSettings(info_setting, modSerialport.TPortChangeOptions.None)
                 If modSerialport_SendReceiveCommand("CID", info, 1000, 1) Then
-                    info2 = info
+                    softwareCode = info
                 End If
 
             End If
-        Catch cancel As CancelExeption
+        Catch cancel As CancelException
             ' A cancel ends quietly with 0 and shows no dialog.
             Return 0
         Catch ex As Exception
@@ -145,7 +145,7 @@ Public Class Dryer
             Return 2
         End If
 
-        If info2 Is String.Empty Then
+        If softwareCode Is String.Empty Then
 
             VDialog.Show(frmUniversalDownload, "No Balance found on selected Port. Please check your Interface Settings.", "No Balance found",
                          MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -155,10 +155,10 @@ Public Class Dryer
 
         ' The type is derived from the first three characters of the code and compared through
         ' selectedDevice's Equals. For a Dryer this means same class and same typ.
-        If selectedDevice.Equals(ElbeliaDevice.GetDeviceFromSoftwareVersion(info2)) Then
+        If selectedDevice.Equals(ElbeliaDevice.GetDeviceFromSoftwareVersion(softwareCode)) Then
             'Device from expected Typ found
-            currentSoftwareCode = info2
-            deviceAnswerd = True
+            currentSoftwareCode = softwareCode
+            deviceAnswered = True
             Return 1
         Else
             'Device from another Typ connected (XT vs EP for example)
@@ -198,18 +198,18 @@ Public Class Dryer
             Case ElbeliaDeviceTyp.EM120
                 If modSerialport_SendReceiveCommand("BID3", info, 600, 1) Then
                     currentSoftwareCode = info.Replace(vbNewLine, String.Empty)
-                    deviceAnswerd = True
+                    deviceAnswered = True
                 End If
                 ' Flags are ORed in, so options found earlier are never cleared by this call.
                 deviceOptions = deviceOptions Or slideInModul.Update_Info
                 deviceOptions = deviceOptions Or dryerUnitModul.Update_Info
-                ' deviceAnswerd is passed as it stands here: true if BID3 answered in this
+                ' deviceAnswered is passed as it stands here: true if BID3 answered in this
                 ' call, otherwise whatever value it held before.
-                deviceOptions = deviceOptions Or modOptions_UpdateLanguageInfo(deviceAnswerd)
+                deviceOptions = deviceOptions Or modOptions_UpdateLanguageInfo(deviceAnswered)
         End Select
         ' The final flag depends only on whether a software code is known, so it overrides the
         ' value set after BID3.
-        deviceAnswerd = (currentSoftwareCode <> String.Empty)
+        deviceAnswered = (currentSoftwareCode <> String.Empty)
     End Sub
 
 

@@ -5,8 +5,8 @@ Public MustInherit Class ElbeliaDevice
     Friend currentSoftwareCode As String = String.Empty
     Friend smartboxSoftwareCode As String = String.Empty
 
-    Friend deviceAnswerd As Boolean = False
-    Friend serialNubmer As Integer = 0
+    Friend deviceAnswered As Boolean = False
+    Friend serialNumber As Integer = 0
 
     Friend deviceOptions As modDeclaration.TDeviceOptions = modDeclaration.TDeviceOptions.NONE
     Friend typ As ElbeliaDeviceTyp
@@ -49,7 +49,7 @@ Public MustInherit Class ElbeliaDevice
 
     ReadOnly Property isDeviceResponsiv As Boolean
         Get
-            Return deviceAnswerd
+            Return deviceAnswered
         End Get
     End Property
 

@@ -102,7 +102,7 @@ Public Class LanguageFile
 
 		With ds_Language
 			' Columns 0 and 1 are not language columns. Row 0 holds the name and row 1 a code,
-			' where code "4" means the name goes through Convert_FromRuski.
+			' where code "4" means the name goes through Convert_FromCyrillic.
 			count = (.Tables("Position").Columns.Count - 2)
 			For i = 2 To 2 + count - 1
 
@@ -113,7 +113,7 @@ Public Class LanguageFile
 				End If
 
 				If CStr(.Tables("Position").Rows(1)(i)) = "4" Then
-					languages.Add(Convert_FromRuski(col))
+					languages.Add(Convert_FromCyrillic(col))
 				Else
 					languages.Add(CStr(.Tables("Position").Rows(0)(i)))
 				End If

@@ -11,7 +11,7 @@ Public Class OtherDevice
     ''' The defaults V850 and 10 MHz stay in effect unless SelectTypAndOptions changes them.
     ''' </summary>
     Private processor_typ As modDeclaration.TProcessor = modDeclaration.TProcessor.Processor_V850
-    Private slidin_frequency As modOptions.TSlideinFrequency = modOptions.TSlideinFrequency.MHZ_10
+    Private slideIn_frequency As modOptions.TSlideinFrequency = modOptions.TSlideinFrequency.MHZ_10
 
 
     Sub New()
@@ -39,13 +39,13 @@ Public Class OtherDevice
             Dim selection = DirectCast(dlg.CustomControl, CtrlBalanceTypSelection)
             Dim device As New OtherDevice()
             With device
-                .processor_typ = selection.processorSeleted
-                .deviceOptions = selection.optionsSeleted
+                .processor_typ = selection.processorSelected
+                .deviceOptions = selection.optionsSelected
 
                 ' The frequency is taken only when SLIDEIN is the sole selected option. In
                 ' combination with other options it stays at 10 MHz.
                 If .deviceOptions = modDeclaration.TDeviceOptions.SLIDEIN Then
-                    .slidin_frequency = selection.SlideinFrequency
+                    .slideIn_frequency = selection.SlideinFrequency
                 End If
 
                 Return device
@@ -125,7 +125,7 @@ Public Class OtherDevice
     End Sub
     Public Overrides Sub DownloadSlideInModul(data As Object, file As Object)
         Dim downloadFile = DirectCast(file, BinaryFile)
-        modDownload_V850_78K.modDownload_Download78K(TExtention.SLIDEIN, downloadFile, slidin_frequency)
+        modDownload_V850_78K.modDownload_Download78K(TExtention.SLIDEIN, downloadFile, slideIn_frequency)
     End Sub
 
     ''' <summary>

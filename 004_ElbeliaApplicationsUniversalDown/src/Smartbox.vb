@@ -42,7 +42,7 @@ Public Class Smartbox
     ''' <summary>
     ''' Returns 1 when the device answered or when the exchange itself failed, 2 when the reply
     ''' starts with "#", and 0 for a short reply, a cancel or any other error. Only a reply
-    ''' longer than 10 characters sets the software code and deviceAnswerd.
+    ''' longer than 10 characters sets the software code and deviceAnswered.
     ''' </summary>
     Public Function VerifyConnectedBalance() As Integer
         Dim response As String = String.Empty
@@ -64,7 +64,7 @@ Public Class Smartbox
                     Me.currentSoftwareCode = bid
 
                     'device answerd
-                    Me.deviceAnswerd = True
+                    Me.deviceAnswered = True
                     Return 1
                 Else
                     VDialog.Show(My.Forms.frmUniversalDownload, "No Balance found on selected Port. Please check your Interface Settings.", "No Balance found", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -75,7 +75,7 @@ Public Class Smartbox
                 Return 1
             End If
 
-        Catch ex As CancelExeption
+        Catch ex As CancelException
             ' A cancel returns 0 without showing a dialog.
             Return 0
         Catch ex As Exception

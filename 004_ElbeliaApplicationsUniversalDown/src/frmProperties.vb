@@ -2,7 +2,7 @@ Imports System.IO
 
 Public Class frmProperties
     'Store current downloadlocation from previous
-    Dim DOWNLOADlOCATION_DEFAULT As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles) & "\UniversalDownload\Downloaded Files"
+    Dim DOWNLOADLOCATION_DEFAULT As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles) & "\UniversalDownload\Downloaded Files"
     '***********************************************************************************************
     Private Sub frmProperties_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         frmProperties_ReadSettings()
@@ -22,7 +22,7 @@ Public Class frmProperties
     Public Sub Init_Settings()
         With My.Settings
             'Check if any settings has been made
-            If .prop_downloadLocation = [String].Empty Then .prop_downloadLocation = DOWNLOADlOCATION_DEFAULT
+            If .prop_downloadLocation = [String].Empty Then .prop_downloadLocation = DOWNLOADLOCATION_DEFAULT
         End With
     End Sub
     '***********************************************************************************************
@@ -45,17 +45,17 @@ Public Class frmProperties
             My.Settings.prop_downloadLocation = Me.TextBox_DownloadLocation.Text
         Catch ex As Exception
             'Problem, so save default location
-            My.Settings.prop_downloadLocation = DOWNLOADlOCATION_DEFAULT
+            My.Settings.prop_downloadLocation = DOWNLOADLOCATION_DEFAULT
         End Try
     End Sub
     '***********************************************************************************************
     Private Sub frmProperties_ReadDownloadLocation()
         'Use the default when the stored directory is missing or is the default itself
-        If (Not Directory.Exists(My.Settings.prop_downloadLocation) Or My.Settings.prop_downloadLocation = DOWNLOADlOCATION_DEFAULT) Then
+        If (Not Directory.Exists(My.Settings.prop_downloadLocation) Or My.Settings.prop_downloadLocation = DOWNLOADLOCATION_DEFAULT) Then
             ' Setting Checked to True raises CheckedChanged, which disables the text box and
             ' browse button.
             CheckBox_DownloadLocation.Checked = True
-            Me.TextBox_DownloadLocation.Text = DOWNLOADlOCATION_DEFAULT
+            Me.TextBox_DownloadLocation.Text = DOWNLOADLOCATION_DEFAULT
         Else
             CheckBox_DownloadLocation.Checked = False
             Me.TextBox_DownloadLocation.Text = My.Settings.prop_downloadLocation
@@ -79,7 +79,7 @@ Public Class frmProperties
         Me.TextBox_DownloadLocation.Enabled = Not cb.Checked
         Me.Button_DownloadLocation.Enabled = Not cb.Checked
         If cb.Checked Then
-            Me.TextBox_DownloadLocation.Text = DOWNLOADlOCATION_DEFAULT
+            Me.TextBox_DownloadLocation.Text = DOWNLOADLOCATION_DEFAULT
         Else
             Dim di As DirectoryInfo
 
@@ -90,7 +90,7 @@ Public Class frmProperties
                 di = New DirectoryInfo(My.Settings.prop_downloadLocation)
             Catch ex As Exception
                 'Problem, so set it to default
-                di = New DirectoryInfo(DOWNLOADlOCATION_DEFAULT)
+                di = New DirectoryInfo(DOWNLOADLOCATION_DEFAULT)
             End Try
             ' FullName resolves a relative stored path, for example "Downloads", against the
             ' current directory.

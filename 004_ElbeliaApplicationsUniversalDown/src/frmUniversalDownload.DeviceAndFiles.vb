@@ -236,11 +236,11 @@ Partial Public Class frmUniversalDownload
         GroupBox_Device_Mode.Enabled = activate
         GroupBox_Device_Port.Enabled = activate
         Button_Change.Enabled = activate
-        LinkLabel_SetInterfaceDeault.Enabled = activate
+        LinkLabel_SetInterfaceDefault.Enabled = activate
         Button_AutoFindDevice.Enabled = activate
     End Sub
 
-    Private Sub LinkLabel_SetInterfaceDefault_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel_SetInterfaceDeault.LinkClicked
+    Private Sub LinkLabel_SetInterfaceDefault_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel_SetInterfaceDefault.LinkClicked
         ' Setze die Default Settings für das Gerät 
         If selectedDevice IsNot Nothing Then
             Dim text As String = selectedDevice.GetInterfaceDefaultString()
@@ -571,7 +571,7 @@ Partial Public Class frmUniversalDownload
             language_File = New LanguageFile(file.FullName, True)
             Language_UpdateFileInfo()
             ' The selection combo boxes are refilled with the languages contained in the new file.
-            DataGridView_SeletedLanguage_UpdateCombobox(language_File.languagesAvailable)
+            DataGridView_SelectedLanguage_UpdateCombobox(language_File.languagesAvailable)
 
             modLogging_WriteToLog("Select Language File: " & language_File.Path & language_File.fileName, TraceEventType.Information)
             ' With ver 2 and rev 5 the caption ends in "(2.05)".
@@ -658,7 +658,7 @@ Partial Public Class frmUniversalDownload
     ''' Fills the first five cells of row 0 with all languages. Cell i is preset with language i;
     ''' with three languages, cells 3 and 4 get the list without a value.
     ''' </summary>
-    Private Sub DataGridView_SeletedLanguage_UpdateCombobox(ByVal languages As String(), Optional ByVal visible As Boolean = True)
+    Private Sub DataGridView_SelectedLanguage_UpdateCombobox(ByVal languages As String(), Optional ByVal visible As Boolean = True)
         Dim cell As DataGridViewComboBoxCell
         For i = 0 To 4
             cell = DataGridView_SelectLanguage.Rows(0).Cells(i)

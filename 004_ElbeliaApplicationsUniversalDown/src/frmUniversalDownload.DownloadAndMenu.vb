@@ -240,7 +240,7 @@ Partial Public Class frmUniversalDownload
                     'error occurs
                     VDialog.Show(Me, "Download Error: " & ex.Message)
                     Download_InitInformationBox(status, "Download Failed...")
-                    frmUnversalDownload_UpdateCurrentTask(actTaskIndex, False)
+                    frmUniversalDownload_UpdateCurrentTask(actTaskIndex, False)
                     modLogging_WriteToLog(ex)
                     Exit While
                 Finally
@@ -255,10 +255,10 @@ Partial Public Class frmUniversalDownload
                 ' its download finished.
                 If cancelCurrentAction = True Then
                     Download_InitInformationBox("Download Aborted", "Download aborted by user...")
-                    frmUnversalDownload_UpdateCurrentTask(actTaskIndex, False)
+                    frmUniversalDownload_UpdateCurrentTask(actTaskIndex, False)
                     Exit While
                 Else
-                    frmUnversalDownload_UpdateCurrentTask(actTaskIndex, True)
+                    frmUniversalDownload_UpdateCurrentTask(actTaskIndex, True)
                 End If
 
 
@@ -302,8 +302,8 @@ Partial Public Class frmUniversalDownload
         Label_DownloadTimeTitle.Visible = visible
     End Sub
     Public Sub Download_SetByteStatus(ByVal state As String, Optional ByVal visible As Boolean = True)
-        Label_DonwloadSize.Text = state
-        Label_DonwloadSize.Visible = visible
+        Label_DownloadSize.Text = state
+        Label_DownloadSize.Visible = visible
     End Sub
     Public Sub Download_SetByteStatus(ByVal actBytes As Long, Optional ByVal targetBytes As Long = -1, Optional ByVal visible As Boolean = True)
         ' maxCount is Static, so a target given once is kept for later calls that pass only
@@ -316,9 +316,9 @@ Partial Public Class frmUniversalDownload
             If targetBytes > 0 Then
                 maxCount = targetBytes
             End If
-            Label_DonwloadSize.Text = String.Format("{0}/{1} Bytes", actBytes, maxCount)
+            Label_DownloadSize.Text = String.Format("{0}/{1} Bytes", actBytes, maxCount)
         End If
-        Label_DonwloadSize.Visible = visible
+        Label_DownloadSize.Visible = visible
     End Sub
     Public Sub Download_SetStatusLine(ByVal status As String, Optional ByVal visible As Boolean = True)
         Label_DownloadStatus.Text = status
@@ -381,10 +381,10 @@ Partial Public Class frmUniversalDownload
     Private Sub frmUniversalDownload_SelectCurrentTask(ByVal currentTaskIndex As Integer)
         Dim index As Integer = currentTaskIndex - 1
         With Me.ListView_DownloadTask.Items(index)
-            .Font = seletedFont 'set current font
+            .Font = selectedFont 'set current font
         End With
     End Sub
-    Private Sub frmUnversalDownload_UpdateCurrentTask(ByVal currentTaskIndex As Integer, ByVal StateOfSuccess As Boolean)
+    Private Sub frmUniversalDownload_UpdateCurrentTask(ByVal currentTaskIndex As Integer, ByVal StateOfSuccess As Boolean)
         Dim index As Integer = currentTaskIndex - 1
         With Me.ListView_DownloadTask.Items(index)
             If StateOfSuccess = True Then
@@ -467,7 +467,7 @@ Partial Public Class frmUniversalDownload
 
             StatusLine_SetStatus(String.Empty)
             If Not args.Cancel Then
-                StautsLine_SetInterfaceAndBalance(Tools.InterfaceForm.TInterfaceSetting.AssignFromString(My.Settings.serialPortSetting), selectedDevice)
+                StatusLine_SetInterfaceAndBalance(Tools.InterfaceForm.TInterfaceSetting.AssignFromString(My.Settings.serialPortSetting), selectedDevice)
                 modLogging_WriteToLog("Selected Interface: " & My.Settings.serialPortSetting, Diagnostics.TraceEventType.Information)
                 modLogging_WriteToLog("selected Device: " & selectedDevice.ToString, Diagnostics.TraceEventType.Information)
             Else
@@ -536,7 +536,7 @@ Partial Public Class frmUniversalDownload
         ToolStripStatusLabel_Interface.Text = String.Empty
         ToolStripStatusLabel_Interface.DisplayStyle = ToolStripItemDisplayStyle.None
     End Sub
-    Private Sub StautsLine_SetInterfaceAndBalance(ByVal settings As Tools.InterfaceForm.TInterfaceSetting, _
+    Private Sub StatusLine_SetInterfaceAndBalance(ByVal settings As Tools.InterfaceForm.TInterfaceSetting, _
                                                   ByVal device As ElbeliaDevice)
         Dim s As String
         ' TryGetValue leaves the image as Nothing when the device type has no entry in the list.

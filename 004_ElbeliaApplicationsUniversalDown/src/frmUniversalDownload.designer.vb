@@ -36,11 +36,11 @@ Partial Class frmUniversalDownload
         Me.ImageList_File = New System.Windows.Forms.ImageList(Me.components)
         Me.GoodBadIcons = New System.Windows.Forms.ImageList(Me.components)
         Me.Button3 = New System.Windows.Forms.Button()
-        Me.ToolTip_ControlInformatio = New System.Windows.Forms.ToolTip(Me.components)
+        Me.ToolTip_ControlInformation = New System.Windows.Forms.ToolTip(Me.components)
         Me.Slieder_BalanceTool = New Elbelia.Components.Slieder.Slieder()
         Me.SplitContainer_DeviceMain = New System.Windows.Forms.SplitContainer()
         Me.CheckBox_Interface_AutoSettings = New System.Windows.Forms.CheckBox()
-        Me.LinkLabel_SetInterfaceDeault = New System.Windows.Forms.LinkLabel()
+        Me.LinkLabel_SetInterfaceDefault = New System.Windows.Forms.LinkLabel()
         Me.Button_Change = New System.Windows.Forms.Button()
         Me.ImageList_General = New System.Windows.Forms.ImageList(Me.components)
         Me.GroupBox_Device_Handshake = New System.Windows.Forms.GroupBox()
@@ -75,9 +75,9 @@ Partial Class frmUniversalDownload
         Me.Button_Language_Refresh = New System.Windows.Forms.Button()
         Me.DataGridView_StoredLanguage = New System.Windows.Forms.DataGridView()
         Me.place_1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.palce_2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.place_2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.place_3 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.palce_4 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.place_4 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.place_5 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Panel_StartDownloadBtn = New System.Windows.Forms.Panel()
         Me.Button_SelectFilePrev = New System.Windows.Forms.Button()
@@ -151,7 +151,7 @@ Partial Class frmUniversalDownload
         Me.ImageList_StartCancel = New System.Windows.Forms.ImageList(Me.components)
         Me.Label_DownloadTime = New System.Windows.Forms.Label()
         Me.Label_DownloadTimeTitle = New System.Windows.Forms.Label()
-        Me.Label_DonwloadSize = New System.Windows.Forms.Label()
+        Me.Label_DownloadSize = New System.Windows.Forms.Label()
         Me.ProgressBar_Download = New System.Windows.Forms.ProgressBar()
         Me.Label_DownloadStatus = New System.Windows.Forms.Label()
         Me.ErrorProvider_General = New System.Windows.Forms.ErrorProvider(Me.components)
@@ -421,7 +421,7 @@ Partial Class frmUniversalDownload
         Me.Slieder_BalanceTool.collapsablePanel2.Name = "panel_tab2"
         Me.Slieder_BalanceTool.collapsablePanel2.Size = New System.Drawing.Size(1, 332)
         Me.Slieder_BalanceTool.collapsablePanel2.TabIndex = 3
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Slieder_BalanceTool.collapsablePanel2, "Setup Section")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Slieder_BalanceTool.collapsablePanel2, "Setup Section")
         '
         'Slieder_BalanceTool.collapsablePanel3
         '
@@ -442,7 +442,7 @@ Partial Class frmUniversalDownload
         Me.Slieder_BalanceTool.collapsablePanel3.Name = "panel_tab3"
         Me.Slieder_BalanceTool.collapsablePanel3.Size = New System.Drawing.Size(551, 332)
         Me.Slieder_BalanceTool.collapsablePanel3.TabIndex = 5
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Slieder_BalanceTool.collapsablePanel3, "File chossing Section")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Slieder_BalanceTool.collapsablePanel3, "File chossing Section")
         '
         'Slieder_BalanceTool.collapsablePanel4
         '
@@ -457,7 +457,7 @@ Partial Class frmUniversalDownload
         Me.Slieder_BalanceTool.collapsablePanel4.Name = "panel_tab4"
         Me.Slieder_BalanceTool.collapsablePanel4.Size = New System.Drawing.Size(1, 332)
         Me.Slieder_BalanceTool.collapsablePanel4.TabIndex = 7
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Slieder_BalanceTool.collapsablePanel4, "Download Section")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Slieder_BalanceTool.collapsablePanel4, "Download Section")
         Me.Slieder_BalanceTool.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Slieder_BalanceTool.faderSpeed = 0.2R
         Me.Slieder_BalanceTool.Location = New System.Drawing.Point(0, 0)
@@ -478,7 +478,7 @@ Partial Class frmUniversalDownload
         '
         Me.SplitContainer_DeviceMain.Panel1.BackColor = System.Drawing.SystemColors.Control
         Me.SplitContainer_DeviceMain.Panel1.Controls.Add(Me.CheckBox_Interface_AutoSettings)
-        Me.SplitContainer_DeviceMain.Panel1.Controls.Add(Me.LinkLabel_SetInterfaceDeault)
+        Me.SplitContainer_DeviceMain.Panel1.Controls.Add(Me.LinkLabel_SetInterfaceDefault)
         Me.SplitContainer_DeviceMain.Panel1.Controls.Add(Me.Button_Change)
         Me.SplitContainer_DeviceMain.Panel1.Controls.Add(Me.GroupBox_Device_Handshake)
         Me.SplitContainer_DeviceMain.Panel1.Controls.Add(Me.GroupBox_Device_Mode)
@@ -505,19 +505,19 @@ Partial Class frmUniversalDownload
         Me.CheckBox_Interface_AutoSettings.Size = New System.Drawing.Size(89, 17)
         Me.CheckBox_Interface_AutoSettings.TabIndex = 6
         Me.CheckBox_Interface_AutoSettings.Text = "Auto Settings"
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.CheckBox_Interface_AutoSettings, "If checked, Interface Settings will be set automatically")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.CheckBox_Interface_AutoSettings, "If checked, Interface Settings will be set automatically")
         Me.CheckBox_Interface_AutoSettings.UseVisualStyleBackColor = True
         '
-        'LinkLabel_SetInterfaceDeault
+        'LinkLabel_SetInterfaceDefault
         '
-        Me.LinkLabel_SetInterfaceDeault.AutoEllipsis = True
-        Me.LinkLabel_SetInterfaceDeault.Location = New System.Drawing.Point(7, 274)
-        Me.LinkLabel_SetInterfaceDeault.Name = "LinkLabel_SetInterfaceDeault"
-        Me.LinkLabel_SetInterfaceDeault.Size = New System.Drawing.Size(122, 46)
-        Me.LinkLabel_SetInterfaceDeault.TabIndex = 28
-        Me.LinkLabel_SetInterfaceDeault.TabStop = True
-        Me.LinkLabel_SetInterfaceDeault.Text = "Set interface to factory setting from selected Balance."
-        Me.LinkLabel_SetInterfaceDeault.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LinkLabel_SetInterfaceDefault.AutoEllipsis = True
+        Me.LinkLabel_SetInterfaceDefault.Location = New System.Drawing.Point(7, 274)
+        Me.LinkLabel_SetInterfaceDefault.Name = "LinkLabel_SetInterfaceDefault"
+        Me.LinkLabel_SetInterfaceDefault.Size = New System.Drawing.Size(122, 46)
+        Me.LinkLabel_SetInterfaceDefault.TabIndex = 28
+        Me.LinkLabel_SetInterfaceDefault.TabStop = True
+        Me.LinkLabel_SetInterfaceDefault.Text = "Set interface to factory setting from selected Balance."
+        Me.LinkLabel_SetInterfaceDefault.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'Button_Change
         '
@@ -527,7 +527,7 @@ Partial Class frmUniversalDownload
         Me.Button_Change.Name = "Button_Change"
         Me.Button_Change.Size = New System.Drawing.Size(45, 45)
         Me.Button_Change.TabIndex = 7
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_Change, "Open Interface Settings Dialog")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_Change, "Open Interface Settings Dialog")
         Me.Button_Change.UseVisualStyleBackColor = True
         '
         'ImageList_General
@@ -563,7 +563,7 @@ Partial Class frmUniversalDownload
         Me.Label_Device_Handshake.TabIndex = 0
         Me.Label_Device_Handshake.Text = "None"
         Me.Label_Device_Handshake.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Label_Device_Handshake, "Interface Handshake Settings")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Label_Device_Handshake, "Interface Handshake Settings")
         '
         'GroupBox_Device_Mode
         '
@@ -584,7 +584,7 @@ Partial Class frmUniversalDownload
         Me.Label_Device_Mode.TabIndex = 0
         Me.Label_Device_Mode.Text = "8 none 1"
         Me.Label_Device_Mode.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Label_Device_Mode, "Interface Settings")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Label_Device_Mode, "Interface Settings")
         '
         'GroupBox_Device_Baudrate
         '
@@ -605,7 +605,7 @@ Partial Class frmUniversalDownload
         Me.Label_Device_Baudrate.TabIndex = 0
         Me.Label_Device_Baudrate.Text = "9600"
         Me.Label_Device_Baudrate.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Label_Device_Baudrate, "Interface Baudrate")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Label_Device_Baudrate, "Interface Baudrate")
         '
         'GroupBox_Device_Port
         '
@@ -626,7 +626,7 @@ Partial Class frmUniversalDownload
         Me.Label_Device_Port.TabIndex = 0
         Me.Label_Device_Port.Text = "COM1"
         Me.Label_Device_Port.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Label_Device_Port, "Interface Portname")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Label_Device_Port, "Interface Portname")
         '
         'Label_Device_Interface
         '
@@ -657,7 +657,7 @@ Partial Class frmUniversalDownload
         Me.Button_Device_Next.Size = New System.Drawing.Size(45, 45)
         Me.Button_Device_Next.TabIndex = 10
         Me.Button_Device_Next.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_Device_Next, "Switch to next Tab")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_Device_Next, "Switch to next Tab")
         Me.Button_Device_Next.UseVisualStyleBackColor = True
         '
         'ImageList_NextPrev
@@ -696,7 +696,7 @@ Partial Class frmUniversalDownload
         Me.ListBox_DeviceList.Name = "ListBox_DeviceList"
         Me.ListBox_DeviceList.Size = New System.Drawing.Size(120, 134)
         Me.ListBox_DeviceList.TabIndex = 8
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.ListBox_DeviceList, "List of Devices")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.ListBox_DeviceList, "List of Devices")
         '
         'Button_AutoFindDevice
         '
@@ -706,7 +706,7 @@ Partial Class frmUniversalDownload
         Me.Button_AutoFindDevice.Name = "Button_AutoFindDevice"
         Me.Button_AutoFindDevice.Size = New System.Drawing.Size(45, 45)
         Me.Button_AutoFindDevice.TabIndex = 9
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_AutoFindDevice, "Find connected Balance automatically")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_AutoFindDevice, "Find connected Balance automatically")
         Me.Button_AutoFindDevice.UseVisualStyleBackColor = True
         '
         'PictureBox_DevicePreview
@@ -718,7 +718,7 @@ Partial Class frmUniversalDownload
         Me.PictureBox_DevicePreview.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
         Me.PictureBox_DevicePreview.TabIndex = 1
         Me.PictureBox_DevicePreview.TabStop = False
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.PictureBox_DevicePreview, "Preview of the selected Device")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.PictureBox_DevicePreview, "Preview of the selected Device")
         '
         'Label_Device_Title
         '
@@ -757,7 +757,7 @@ Partial Class frmUniversalDownload
         Me.DropDownPanel_Language.Size = New System.Drawing.Size(547, 25)
         Me.DropDownPanel_Language.TabIndex = 5
         Me.DropDownPanel_Language.Title = "Update Languages"
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.DropDownPanel_Language, "Select File to download")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.DropDownPanel_Language, "Select File to download")
         Me.DropDownPanel_Language.TopBackgroundColor = System.Drawing.Color.FromArgb(CType(CType(215, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(227, Byte), Integer))
         '
         'GroupBox_NewLanguage
@@ -865,7 +865,7 @@ Partial Class frmUniversalDownload
         Me.Button_Language_OpenLocal.Name = "Button_Language_OpenLocal"
         Me.Button_Language_OpenLocal.Size = New System.Drawing.Size(45, 45)
         Me.Button_Language_OpenLocal.TabIndex = 2
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_Language_OpenLocal, "Open File")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_Language_OpenLocal, "Open File")
         Me.Button_Language_OpenLocal.UseVisualStyleBackColor = True
         '
         'GroupBox_StoredLanguage
@@ -888,7 +888,7 @@ Partial Class frmUniversalDownload
         Me.Button_Language_Refresh.Name = "Button_Language_Refresh"
         Me.Button_Language_Refresh.Size = New System.Drawing.Size(31, 34)
         Me.Button_Language_Refresh.TabIndex = 3
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_Language_Refresh, "Open File")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_Language_Refresh, "Open File")
         Me.Button_Language_Refresh.UseVisualStyleBackColor = True
         '
         'DataGridView_StoredLanguage
@@ -907,7 +907,7 @@ Partial Class frmUniversalDownload
         DataGridViewCellStyle10.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
         Me.DataGridView_StoredLanguage.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle10
         Me.DataGridView_StoredLanguage.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.DataGridView_StoredLanguage.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.place_1, Me.palce_2, Me.place_3, Me.palce_4, Me.place_5})
+        Me.DataGridView_StoredLanguage.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.place_1, Me.place_2, Me.place_3, Me.place_4, Me.place_5})
         DataGridViewCellStyle11.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle11.BackColor = System.Drawing.SystemColors.Window
         DataGridViewCellStyle11.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -935,15 +935,15 @@ Partial Class frmUniversalDownload
         Me.place_1.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         Me.place_1.ToolTipText = "Language Stored on Place 1 in Balance"
         '
-        'palce_2
+        'place_2
         '
-        Me.palce_2.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
-        Me.palce_2.HeaderText = "Place 2"
-        Me.palce_2.Name = "palce_2"
-        Me.palce_2.ReadOnly = True
-        Me.palce_2.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.palce_2.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.palce_2.ToolTipText = "Language Stored on Place 2 in Balance"
+        Me.place_2.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
+        Me.place_2.HeaderText = "Place 2"
+        Me.place_2.Name = "place_2"
+        Me.place_2.ReadOnly = True
+        Me.place_2.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.place_2.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.place_2.ToolTipText = "Language Stored on Place 2 in Balance"
         '
         'place_3
         '
@@ -955,15 +955,15 @@ Partial Class frmUniversalDownload
         Me.place_3.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         Me.place_3.ToolTipText = "Language Stored on Place 3 in Balance"
         '
-        'palce_4
+        'place_4
         '
-        Me.palce_4.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
-        Me.palce_4.HeaderText = "Place 4"
-        Me.palce_4.Name = "palce_4"
-        Me.palce_4.ReadOnly = True
-        Me.palce_4.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.palce_4.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
-        Me.palce_4.ToolTipText = "Language Stored on Place 4 in Balance"
+        Me.place_4.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
+        Me.place_4.HeaderText = "Place 4"
+        Me.place_4.Name = "place_4"
+        Me.place_4.ReadOnly = True
+        Me.place_4.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.place_4.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.place_4.ToolTipText = "Language Stored on Place 4 in Balance"
         '
         'place_5
         '
@@ -994,7 +994,7 @@ Partial Class frmUniversalDownload
         Me.Button_SelectFilePrev.Size = New System.Drawing.Size(45, 45)
         Me.Button_SelectFilePrev.TabIndex = 7
         Me.Button_SelectFilePrev.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_SelectFilePrev, "Switch to previous Tab")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_SelectFilePrev, "Switch to previous Tab")
         Me.Button_SelectFilePrev.UseVisualStyleBackColor = True
         '
         'Button_SelectFileNext
@@ -1005,7 +1005,7 @@ Partial Class frmUniversalDownload
         Me.Button_SelectFileNext.Name = "Button_SelectFileNext"
         Me.Button_SelectFileNext.Size = New System.Drawing.Size(45, 45)
         Me.Button_SelectFileNext.TabIndex = 6
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_SelectFileNext, "Switch to next Tab")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_SelectFileNext, "Switch to next Tab")
         Me.Button_SelectFileNext.UseVisualStyleBackColor = True
         '
         'DropDownPanel_Loadcell
@@ -1046,7 +1046,7 @@ Partial Class frmUniversalDownload
         Me.Button_LoadcellLoc.Name = "Button_LoadcellLoc"
         Me.Button_LoadcellLoc.Size = New System.Drawing.Size(45, 45)
         Me.Button_LoadcellLoc.TabIndex = 11
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_LoadcellLoc, "Open File")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_LoadcellLoc, "Open File")
         Me.Button_LoadcellLoc.UseVisualStyleBackColor = True
         '
         'Label_Loadcell_NoFile
@@ -1071,7 +1071,7 @@ Partial Class frmUniversalDownload
         Me.CheckBox_LoadcellWeb.Name = "CheckBox_LoadcellWeb"
         Me.CheckBox_LoadcellWeb.Size = New System.Drawing.Size(45, 45)
         Me.CheckBox_LoadcellWeb.TabIndex = 12
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.CheckBox_LoadcellWeb, "Download from Internet")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.CheckBox_LoadcellWeb, "Download from Internet")
         Me.CheckBox_LoadcellWeb.UseVisualStyleBackColor = False
         Me.CheckBox_LoadcellWeb.Visible = False
         '
@@ -1170,7 +1170,7 @@ Partial Class frmUniversalDownload
         Me.DropDownPanel_DryerUnit.Size = New System.Drawing.Size(547, 25)
         Me.DropDownPanel_DryerUnit.TabIndex = 3
         Me.DropDownPanel_DryerUnit.Title = "Update HeatingUnit"
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.DropDownPanel_DryerUnit, "Select File to download")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.DropDownPanel_DryerUnit, "Select File to download")
         Me.DropDownPanel_DryerUnit.TopBackgroundColor = System.Drawing.Color.FromArgb(CType(CType(215, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(227, Byte), Integer))
         '
         'Button_DryerUnitLocal
@@ -1183,7 +1183,7 @@ Partial Class frmUniversalDownload
         Me.Button_DryerUnitLocal.Name = "Button_DryerUnitLocal"
         Me.Button_DryerUnitLocal.Size = New System.Drawing.Size(45, 45)
         Me.Button_DryerUnitLocal.TabIndex = 7
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_DryerUnitLocal, "Open File")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_DryerUnitLocal, "Open File")
         Me.Button_DryerUnitLocal.UseVisualStyleBackColor = True
         '
         'Label_DryerUnit_NoFile
@@ -1208,7 +1208,7 @@ Partial Class frmUniversalDownload
         Me.CheckBox_DryerUnitWeb.Name = "CheckBox_DryerUnitWeb"
         Me.CheckBox_DryerUnitWeb.Size = New System.Drawing.Size(45, 45)
         Me.CheckBox_DryerUnitWeb.TabIndex = 8
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.CheckBox_DryerUnitWeb, "Download from Internet")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.CheckBox_DryerUnitWeb, "Download from Internet")
         Me.CheckBox_DryerUnitWeb.UseVisualStyleBackColor = False
         Me.CheckBox_DryerUnitWeb.Visible = False
         '
@@ -1309,7 +1309,7 @@ Partial Class frmUniversalDownload
         Me.DropDownPanel_Draftshield.Size = New System.Drawing.Size(547, 25)
         Me.DropDownPanel_Draftshield.TabIndex = 2
         Me.DropDownPanel_Draftshield.Title = "Update Draftshield"
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.DropDownPanel_Draftshield, "Select File to download")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.DropDownPanel_Draftshield, "Select File to download")
         Me.DropDownPanel_Draftshield.TopBackgroundColor = System.Drawing.Color.FromArgb(CType(CType(215, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(227, Byte), Integer))
         '
         'Label_Draftshield_NoFile
@@ -1331,7 +1331,7 @@ Partial Class frmUniversalDownload
         Me.Button_DraftshieldLocal.Name = "Button_DraftshieldLocal"
         Me.Button_DraftshieldLocal.Size = New System.Drawing.Size(45, 45)
         Me.Button_DraftshieldLocal.TabIndex = 9
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_DraftshieldLocal, "Open File")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_DraftshieldLocal, "Open File")
         Me.Button_DraftshieldLocal.UseVisualStyleBackColor = True
         '
         'Panel_DrafshieldFileInfo
@@ -1416,7 +1416,7 @@ Partial Class frmUniversalDownload
         Me.CheckBox_DraftshieldWeb.Name = "CheckBox_DraftshieldWeb"
         Me.CheckBox_DraftshieldWeb.Size = New System.Drawing.Size(45, 45)
         Me.CheckBox_DraftshieldWeb.TabIndex = 10
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.CheckBox_DraftshieldWeb, "Download from Internet")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.CheckBox_DraftshieldWeb, "Download from Internet")
         Me.CheckBox_DraftshieldWeb.UseVisualStyleBackColor = False
         Me.CheckBox_DraftshieldWeb.Visible = False
         '
@@ -1448,7 +1448,7 @@ Partial Class frmUniversalDownload
         Me.DropDownPanel_SlideInModul.Size = New System.Drawing.Size(547, 25)
         Me.DropDownPanel_SlideInModul.TabIndex = 1
         Me.DropDownPanel_SlideInModul.Title = "Update SlideIn Modul"
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.DropDownPanel_SlideInModul, "Select File to download")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.DropDownPanel_SlideInModul, "Select File to download")
         Me.DropDownPanel_SlideInModul.TopBackgroundColor = System.Drawing.Color.FromArgb(CType(CType(215, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(227, Byte), Integer))
         '
         'Label_SlideIn_NoFile
@@ -1539,7 +1539,7 @@ Partial Class frmUniversalDownload
         Me.Button_SlideInLocal.Name = "Button_SlideInLocal"
         Me.Button_SlideInLocal.Size = New System.Drawing.Size(45, 45)
         Me.Button_SlideInLocal.TabIndex = 3
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_SlideInLocal, "Open File")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_SlideInLocal, "Open File")
         Me.Button_SlideInLocal.UseVisualStyleBackColor = True
         '
         'CheckBox_SlideInWeb
@@ -1555,7 +1555,7 @@ Partial Class frmUniversalDownload
         Me.CheckBox_SlideInWeb.Name = "CheckBox_SlideInWeb"
         Me.CheckBox_SlideInWeb.Size = New System.Drawing.Size(45, 45)
         Me.CheckBox_SlideInWeb.TabIndex = 5
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.CheckBox_SlideInWeb, "Download from Internet")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.CheckBox_SlideInWeb, "Download from Internet")
         Me.CheckBox_SlideInWeb.UseVisualStyleBackColor = False
         Me.CheckBox_SlideInWeb.Visible = False
         '
@@ -1588,7 +1588,7 @@ Partial Class frmUniversalDownload
         Me.DropDownPanel_MainDevice.Size = New System.Drawing.Size(547, 25)
         Me.DropDownPanel_MainDevice.TabIndex = 0
         Me.DropDownPanel_MainDevice.Title = "Donwload 360EP"
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.DropDownPanel_MainDevice, "Select File to download")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.DropDownPanel_MainDevice, "Select File to download")
         Me.DropDownPanel_MainDevice.TopBackgroundColor = System.Drawing.Color.FromArgb(CType(CType(215, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(227, Byte), Integer))
         '
         'Label_Processor_NoFile
@@ -1682,7 +1682,7 @@ Partial Class frmUniversalDownload
         Me.CheckBox_ProcessorWeb.Name = "CheckBox_ProcessorWeb"
         Me.CheckBox_ProcessorWeb.Size = New System.Drawing.Size(45, 45)
         Me.CheckBox_ProcessorWeb.TabIndex = 1
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.CheckBox_ProcessorWeb, "Download from Internet")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.CheckBox_ProcessorWeb, "Download from Internet")
         Me.CheckBox_ProcessorWeb.UseVisualStyleBackColor = False
         Me.CheckBox_ProcessorWeb.Visible = False
         '
@@ -1696,7 +1696,7 @@ Partial Class frmUniversalDownload
         Me.Button_ProcessorLocal.Name = "Button_ProcessorLocal"
         Me.Button_ProcessorLocal.Size = New System.Drawing.Size(45, 45)
         Me.Button_ProcessorLocal.TabIndex = 0
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_ProcessorLocal, "Open File")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_ProcessorLocal, "Open File")
         Me.Button_ProcessorLocal.UseVisualStyleBackColor = True
         '
         'Panel_File_Header
@@ -1737,7 +1737,7 @@ Partial Class frmUniversalDownload
         Me.Button_DownloadPrev.Size = New System.Drawing.Size(45, 45)
         Me.Button_DownloadPrev.TabIndex = 3
         Me.Button_DownloadPrev.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_DownloadPrev, "Switch to previous Tab")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_DownloadPrev, "Switch to previous Tab")
         Me.Button_DownloadPrev.UseVisualStyleBackColor = True
         '
         'Label_DownloadTitle
@@ -1791,7 +1791,7 @@ Partial Class frmUniversalDownload
         Me.ListView_DownloadTask.SmallImageList = Me.GoodBadIcons
         Me.ListView_DownloadTask.TabIndex = 1
         Me.ListView_DownloadTask.TileSize = New System.Drawing.Size(170, 30)
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.ListView_DownloadTask, "The list of Tasks to be done")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.ListView_DownloadTask, "The list of Tasks to be done")
         Me.ListView_DownloadTask.UseCompatibleStateImageBehavior = False
         Me.ListView_DownloadTask.View = System.Windows.Forms.View.List
         '
@@ -1806,7 +1806,7 @@ Partial Class frmUniversalDownload
         Me.GroupBox_DownloadInfo.Controls.Add(Me.Button_Download_Start)
         Me.GroupBox_DownloadInfo.Controls.Add(Me.Label_DownloadTime)
         Me.GroupBox_DownloadInfo.Controls.Add(Me.Label_DownloadTimeTitle)
-        Me.GroupBox_DownloadInfo.Controls.Add(Me.Label_DonwloadSize)
+        Me.GroupBox_DownloadInfo.Controls.Add(Me.Label_DownloadSize)
         Me.GroupBox_DownloadInfo.Controls.Add(Me.ProgressBar_Download)
         Me.GroupBox_DownloadInfo.Controls.Add(Me.Label_DownloadStatus)
         Me.GroupBox_DownloadInfo.Location = New System.Drawing.Point(3, 100)
@@ -1824,7 +1824,7 @@ Partial Class frmUniversalDownload
         Me.Button_Download_Start.Name = "Button_Download_Start"
         Me.Button_Download_Start.Size = New System.Drawing.Size(45, 45)
         Me.Button_Download_Start.TabIndex = 2
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.Button_Download_Start, "Start Download")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.Button_Download_Start, "Start Download")
         Me.Button_Download_Start.UseVisualStyleBackColor = True
         '
         'ImageList_StartCancel
@@ -1856,15 +1856,15 @@ Partial Class frmUniversalDownload
         Me.Label_DownloadTimeTitle.TabIndex = 10
         Me.Label_DownloadTimeTitle.Text = "Remaining Time"
         '
-        'Label_DonwloadSize
+        'Label_DownloadSize
         '
-        Me.Label_DonwloadSize.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label_DonwloadSize.Location = New System.Drawing.Point(232, 71)
-        Me.Label_DonwloadSize.Name = "Label_DonwloadSize"
-        Me.Label_DonwloadSize.Size = New System.Drawing.Size(206, 16)
-        Me.Label_DonwloadSize.TabIndex = 9
-        Me.Label_DonwloadSize.Text = "0 / 12458 kB"
-        Me.Label_DonwloadSize.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.Label_DownloadSize.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label_DownloadSize.Location = New System.Drawing.Point(232, 71)
+        Me.Label_DownloadSize.Name = "Label_DownloadSize"
+        Me.Label_DownloadSize.Size = New System.Drawing.Size(206, 16)
+        Me.Label_DownloadSize.TabIndex = 9
+        Me.Label_DownloadSize.Text = "0 / 12458 kB"
+        Me.Label_DownloadSize.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'ProgressBar_Download
         '
@@ -1874,7 +1874,7 @@ Partial Class frmUniversalDownload
         Me.ProgressBar_Download.Step = 1
         Me.ProgressBar_Download.Style = System.Windows.Forms.ProgressBarStyle.Continuous
         Me.ProgressBar_Download.TabIndex = 1
-        Me.ToolTip_ControlInformatio.SetToolTip(Me.ProgressBar_Download, "Download progress")
+        Me.ToolTip_ControlInformation.SetToolTip(Me.ProgressBar_Download, "Download progress")
         '
         'Label_DownloadStatus
         '

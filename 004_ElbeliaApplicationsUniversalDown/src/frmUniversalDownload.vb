@@ -68,9 +68,9 @@ Partial Public Class frmUniversalDownload
     Friend WithEvents Button_Download_Start As System.Windows.Forms.Button
     Friend WithEvents Label_DownloadStatus As System.Windows.Forms.Label
     Friend WithEvents Button_Device_Next As System.Windows.Forms.Button
-    Friend WithEvents Label_DonwloadSize As System.Windows.Forms.Label
+    Friend WithEvents Label_DownloadSize As System.Windows.Forms.Label
     Friend WithEvents Button_SelectFileNext As System.Windows.Forms.Button
-    Friend WithEvents ToolTip_ControlInformatio As System.Windows.Forms.ToolTip
+    Friend WithEvents ToolTip_ControlInformation As System.Windows.Forms.ToolTip
     Friend WithEvents ImageList_File As System.Windows.Forms.ImageList
     Friend WithEvents DropDownPanel_Language As Elbelia.Components.DropDownPanel.DropDownPanel
     Friend WithEvents Button_SlideInLocal As System.Windows.Forms.Button
@@ -101,7 +101,7 @@ Partial Public Class frmUniversalDownload
     Friend WithEvents Label_Processor_FileLoc As System.Windows.Forms.Label
     Friend WithEvents Label_Processor_FileSize As System.Windows.Forms.Label
     Friend WithEvents Label_Processor_NoFile As System.Windows.Forms.Label
-    Friend WithEvents LinkLabel_SetInterfaceDeault As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel_SetInterfaceDefault As System.Windows.Forms.LinkLabel
     Friend WithEvents DropDownPanel_DryerUnit As Elbelia.Components.DropDownPanel.DropDownPanel
     Friend WithEvents Label_DownloadTime As System.Windows.Forms.Label
     Friend WithEvents ImageList_NextPrev As System.Windows.Forms.ImageList
@@ -159,9 +159,9 @@ Partial Public Class frmUniversalDownload
     ''' compiles.
     ''' </summary>
     Friend WithEvents place_1 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents palce_2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents place_2 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents place_3 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents palce_4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents place_4 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents place_5 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents GroupBox_NewLanguage As System.Windows.Forms.GroupBox
     Friend WithEvents Button_Language_OpenLocal As System.Windows.Forms.Button
@@ -204,12 +204,9 @@ Partial Public Class frmUniversalDownload
 
     ''' <summary>
     ''' There is one field per download target, and each is set and cleared on its own.
-    ''' windshieldModul_Binary and draftshield_Binary are separate fields, so filling one leaves the
-    ''' other unchanged.
     ''' </summary>
     Private processor_Binary As BinaryFile
     Private slideInModul_Binary As BinaryFile
-    Private windshieldModul_Binary As BinaryFile
     Private dryerUnit_Binary As BinaryFile
     Private draftshield_Binary As BinaryFile
     Private loadcell_Binary As BinaryFile
@@ -226,7 +223,7 @@ Partial Public Class frmUniversalDownload
     ''' on an empty Queue throws InvalidOperationException, so check Count first.
     ''' </summary>
     Private taskListCollection As New Queue(Of modDeclaration.TTaskListItem)
-    Private seletedFont As Font
+    Private selectedFont As Font
     ''' <summary>
     ''' TToolMode is a type nested in this same class, qualified here as
     ''' frmUniversalDownload.TToolMode. Until assigned, the field holds its type's default value.

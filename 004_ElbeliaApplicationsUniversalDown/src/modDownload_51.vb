@@ -259,9 +259,9 @@ Module modDownload_51
         ' READE3F0 is tried first and READDR3F0 as fallback; an empty string is returned if both
         ' fail.
         If modSerialport_SendReceiveCommand("READE3F0", retVal, 4100, 1) Then
-            retVal = modTools_CovertToDeviceSoftware(retVal)
+            retVal = modTools_ConvertToDeviceSoftware(retVal)
         ElseIf modSerialport_SendReceiveCommand("READDR3F0", retVal, 4100, 1) Then
-            retVal = modTools_CovertToDeviceSoftware(retVal)
+            retVal = modTools_ConvertToDeviceSoftware(retVal)
         End If
 
         Return retVal

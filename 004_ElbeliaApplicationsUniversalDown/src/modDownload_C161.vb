@@ -36,7 +36,7 @@ Module modDownload_C161
         If modSerialport_SendReceiveCommand("READE3F0", String_AnswerFromDevice, 4100, 1) Then
 
             'the String will be convertted in the Format PMY VXXXXX 
-            String_AnswerFromDevice = modTools_CovertToDeviceSoftware(String_AnswerFromDevice)
+            String_AnswerFromDevice = modTools_ConvertToDeviceSoftware(String_AnswerFromDevice)
         End If
 
         Return String_AnswerFromDevice

@@ -121,7 +121,7 @@ Module modDownload_V850_78K
     Public Const CMD_BLOCK_BLANK As Byte = &H32
     Public Const CMD_READ As Byte = &H50
     Public Const CMD_FREQ_SET As Byte = &H90
-    Public Const CMD_BUADRATE_SET As Byte = &H9A
+    Public Const CMD_BAUDRATE_SET As Byte = &H9A
     Public Const CMD_SECURITY As Byte = &HA0
 #End Region
 
@@ -444,11 +444,11 @@ Module modDownload_V850_78K
     ''' <remarks></remarks>
     Private Sub modDownload_V850_78K_SendInitCommand(ByVal ms As Integer)
         ' Two zero bytes, sent ms apart, come before the first reset.
-        Dim Tose(0) As Byte
-        Tose(0) = 0
-        modSerialport_Write(Tose)
+        Dim zeroByte(0) As Byte
+        zeroByte(0) = 0
+        modSerialport_Write(zeroByte)
         delay_ms(ms)
-        modSerialport_Write(Tose)
+        modSerialport_Write(zeroByte)
     End Sub
 
     ''' <summary>
@@ -499,7 +499,7 @@ Module modDownload_V850_78K
         End Select
         ' An unlisted rate sends nothing and returns STATUS_TOE.
         If Not String.Equals(bR, String.Empty) Then
-            modDownload_V850_78K_SendCommand(CMD_BUADRATE_SET, bR)
+            modDownload_V850_78K_SendCommand(CMD_BAUDRATE_SET, bR)
             ' The PC switches speed right after sending the command, and the following reset
             ' checks that both sides talk at the new rate.
             modSerialport.baudrate = baudrate
@@ -592,7 +592,7 @@ Module modDownload_V850_78K
         Dim filesize As Integer = 0
         Dim answer As String = String.Empty
         Dim length As Integer
-        Dim eund As Integer
+        Dim startTick As Integer
         status = TStatus_V850_78K.STATUS_UNKOWNERROR
         Try
             reader = New BinaryReader(New FileStream(binary.FullFilename, FileMode.Open, FileAccess.Read))
@@ -607,7 +607,7 @@ Module modDownload_V850_78K
             Return TStatus_V850_78K.STATUS_PMEAs
         End Try
 
-        eund = modTools.GetTickCount
+        startTick = modTools.GetTickCount
         'Perform rest of download
         frmUniversalDownload.Download_SetByteStatus(String.Format("0/{0} Byte", flashsize), True)
         ' The progress maximum is flashsize + 1, the number of bytes the loop sends.
@@ -644,7 +644,7 @@ Module modDownload_V850_78K
                 Exit While
             End If
             'Perform rest of download
-            frmUniversalDownload.Download_SetTimeRemain((flashsize - readBytes) * ((modTools.GetTickCount - eund) / 1000) / readBytes, True)
+            frmUniversalDownload.Download_SetTimeRemain((flashsize - readBytes) * ((modTools.GetTickCount - startTick) / 1000) / readBytes, True)
             frmUniversalDownload.Download_SetByteStatus(String.Format("{0}/{1} Byte", readBytes, flashsize + 1), True)
             frmUniversalDownload.Download_ProgressBar_SetProgress(readBytes)
 

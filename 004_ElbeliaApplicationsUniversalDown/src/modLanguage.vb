@@ -37,12 +37,12 @@ End Structure
 
 Module modLanguage
 
-    Private Const LANGUAGE_POISTIONSTART As String = "A7"
+    Private Const LANGUAGE_POSITIONSTART As String = "A7"
 
     Public Const MAX_STRING_SIZE As Integer = 40
     Public Const MAX_LANGUAGE As Integer = 5
 
-    Public Const LANGUAGE_EXTENTION As String = "lang"
+    Public Const LANGUAGE_EXTENSION As String = "lang"
 
     Public DGV_HEADER_TEXT() As String = {"Language1", "Language2", "Language3", "Language4", "Language5"}
 
@@ -216,7 +216,7 @@ Module modLanguage
                 ' A name whose first three characters are all above 128 is taken to be in the
                 ' device's Cyrillic encoding.
                 If _language.Length > 2 AndAlso AscW(_language(0)) > 128 AndAlso AscW(_language(1)) > 128 AndAlso AscW(_language(2)) > 128 Then
-                    _language = Convert_FromRuski(_language)
+                    _language = Convert_FromCyrillic(_language)
                 End If
             End If
             info.deviceList(i - 1) = _language
@@ -229,12 +229,12 @@ Module modLanguage
     ''' Moves two byte ranges into the Cyrillic block, for example &amp;H80 becomes U+0410 and
     ''' &amp;HE0 becomes U+0440. Every other character is dropped.
     ''' </summary>
-    Public Function Convert_FromRuski(ByVal ruski As String) As String
+    Public Function Convert_FromCyrillic(ByVal cyrillic As String) As String
         Dim i As Integer
         Dim c As Char
         Dim res As String = String.Empty
-        For i = 0 To ruski.Length - 1
-            c = ruski(i)
+        For i = 0 To cyrillic.Length - 1
+            c = cyrillic(i)
             Select Case AscW(c)
                 Case &H80 To &HAF
                     res += ChrW((AscW(c) - &H80 + &H410))
@@ -242,7 +242,7 @@ Module modLanguage
                     res += ChrW((AscW(c) - &HE0 + &H440))
             End Select
         Next
-        Convert_FromRuski = res
+        Convert_FromCyrillic = res
     End Function
 
     ''' <summary>

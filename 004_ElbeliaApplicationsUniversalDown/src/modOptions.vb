@@ -12,7 +12,7 @@ Public Module modOptions
     Private Const DRYERUNIT_DEFAULTSOFTWARE As String = _
                 "Heating Unit Binary({0}*)|{0}*"
 
-    Private LANGUAGE_FILEFILETER As String = _
+    Private LANGUAGE_FILEFILTER As String = _
                 "Language File(*.lang)|*.lang"
 
     Public Enum TSlideInTyp
@@ -54,7 +54,7 @@ Public Module modOptions
         ''' </summary>
         Public Function Update_Info() As TDeviceOptions
             Dim slideIn_Sistate As Integer = modOptions_GetSISTATE()
-            Dim updatetOptions As TDeviceOptions
+            Dim updatedOptions As TDeviceOptions
 
             ' Bit 0 of the SISTATE value flags a fitted slide-in. The mask equals 1, so this tests
             ' that bit alone. -1 (a reply without the tag) flags nothing.
@@ -64,18 +64,18 @@ Public Module modOptions
                 If slideIn_Info.Length < 2 Then slideIn_Info = {String.Empty, String.Empty}
                 ' The second line of the SIID reply carries the board ID. An unrecognised prefix
                 ' still counts as connected, with type Unkown.
-                slidein_typ = GetSlidInFromBID(slideIn_Info(1))
+                slidein_typ = GetSlideInFromBID(slideIn_Info(1))
                 isConnected = (slidein_typ <> TSlideInTyp.None)
                 currentSoftwareCode = slideIn_Info(1)
-                updatetOptions = TDeviceOptions.SLIDEIN
+                updatedOptions = TDeviceOptions.SLIDEIN
             Else
                 isConnected = False
                 slidein_typ = TSlideInTyp.None
                 currentSoftwareCode = String.Empty
-                updatetOptions = TDeviceOptions.NONE
+                updatedOptions = TDeviceOptions.NONE
             End If
 
-            Return updatetOptions
+            Return updatedOptions
         End Function
 
         Public Function GetFileName(ByVal validateFunction As ValidateFilename_Callback) As String
@@ -107,14 +107,14 @@ Public Module modOptions
         End Property
 
         Public Function Update_Info() As TDeviceOptions
-            Dim draftshielid_Sistate As Integer = modOptions_GetDSSTATE()
+            Dim draftshield_Sistate As Integer = modOptions_GetDSSTATE()
 
             ' Bit 1 (value 2) of the DSSTATE value flags a fitted draftshield; -1 flags nothing.
-            If draftshielid_Sistate <> -1 AndAlso (draftshielid_Sistate And DRAFTSHIELD_ON_MASK) = DRAFTSHIELD_ON_MASK Then
-                Dim draftshielid_Info() As String = modOptions_GetDSID()
+            If draftshield_Sistate <> -1 AndAlso (draftshield_Sistate And DRAFTSHIELD_ON_MASK) = DRAFTSHIELD_ON_MASK Then
+                Dim draftshield_Info() As String = modOptions_GetDSID()
                 ' Without a second line the software code is empty.
-                If draftshielid_Info.Length < 2 Then draftshielid_Info = {String.Empty, String.Empty}
-                currentSoftwareCode = draftshielid_Info(1)
+                If draftshield_Info.Length < 2 Then draftshield_Info = {String.Empty, String.Empty}
+                currentSoftwareCode = draftshield_Info(1)
                 isConnected = True
                 Return TDeviceOptions.DRAFTSHIELD
             Else
@@ -141,7 +141,7 @@ Public Module modOptions
     End Structure
 
     Public Structure TDryerUnitModul
-        Private isResponiv As Boolean
+        Private isResponsiv As Boolean
         Private currentSoftwareCode As String
 
         Public ReadOnly Property currentSoftware() As String
@@ -157,8 +157,8 @@ Public Module modOptions
             currentSoftwareCode = BID
 
             ' An empty BID means no usable reply, so the unit is reported as absent.
-            isResponiv = (BID <> String.Empty)
-            If isResponiv = True Then
+            isResponsiv = (BID <> String.Empty)
+            If isResponsiv = True Then
                 updateOption = TDeviceOptions.DRYERUNIT
             End If
 
@@ -225,7 +225,7 @@ Public Module modOptions
     ''' <summary>
     ''' Only an empty ID maps to None. Any other unmatched prefix gives Unkown.
     ''' </summary>
-    Private Function GetSlidInFromBID(ByVal bid As String) As TSlideInTyp
+    Private Function GetSlideInFromBID(ByVal bid As String) As TSlideInTyp
         If bid = String.Empty Then
             Return TSlideInTyp.None
         End If
@@ -388,19 +388,17 @@ Public Module modOptions
     Public Function modOptions_GetLanguageFilename() As String
         Dim Filename As String
 
-        Filename = modTools_OpenFileDialog(My.Settings.openFileDlg_language, LANGUAGE_FILEFILETER, Nothing)
+        Filename = modTools_OpenFileDialog(My.Settings.openFileDlg_language, LANGUAGE_FILEFILTER, Nothing)
 
         Return Filename
     End Function
 
     Public Function modOptions_isValidLanguageFile(ByVal path As String) As Boolean
         Dim answer As String
-        Dim path2 As String
-        path2 = path
 
         Dim version_past As String
         ' A file with no readable version is rejected before the device is queried.
-        version_past = LanguageFile.GetVersion(path2)
+        version_past = LanguageFile.GetVersion(path)
 
         If version_past = String.Empty Then
             Return False

@@ -68,7 +68,7 @@ Public Module modSerialport
         Return result
     End Function
 
-    Public Sub modSerialport_ReInitalize()
+    Public Sub modSerialport_ReInitialize()
         Try
             Dim setup As TInterfaceSetting
             setup = TInterfaceSetting.CopyFromSerialport(port)
@@ -316,7 +316,7 @@ Public Module modSerialport
                 Application.DoEvents()
                 If cancelCurrentAction Then
                     If Not wasOpen Then modSerialport_ClosePort()
-                    Throw New CancelExeption
+                    Throw New CancelException
                 End If
 
                 ' collecting data
@@ -440,11 +440,11 @@ Public Module modSerialport
     '########################################################################
     'reads from the com port to the given timout
     ' next ETX
-    Public Function modSerialport_ReadToETX(ByVal timout_ms As Integer) As String
+    Public Function modSerialport_ReadToETX(ByVal timeout_ms As Integer) As String
         Dim data As String
         modSerialport_ReadToETX = String.Empty
 
-        timout_ms += GetTickCount()
+        timeout_ms += GetTickCount()
         Do
             Application.DoEvents()
             If cancelCurrentAction Then Exit Do
@@ -453,7 +453,7 @@ Public Module modSerialport
             data = If(sp.BytesToRead > 0, sp.ReadExisting(), String.Empty) ' Mono's ReadExisting waits and throws when no byte is there
             modSerialport_ReadToETX = modSerialport_ReadToETX & data
 
-        Loop While data.IndexOf(Chr(3)) < 0 AndAlso (port.BytesToWrite > 0 Or GetTickCount() < timout_ms)
+        Loop While data.IndexOf(Chr(3)) < 0 AndAlso (port.BytesToWrite > 0 Or GetTickCount() < timeout_ms)
     End Function
 
     '########################################################################
@@ -632,9 +632,9 @@ Public Module modSerialport
             sp.NewLine = PORT_NEWLINE_STRING
             sp.WriteTimeout = PORT_WRITETIMEOUT
             startTime = GetTickCount()
-            ' Combinations are tried in the order of AUTOSETTING_BAURATES, then
+            ' Combinations are tried in the order of AUTOSETTING_BAUDRATES, then
             ' AUTOSETTING_SETTINGS, so earlier entries win.
-            For Each buadrate In AUTOSETTING_BAURATES
+            For Each buadrate In AUTOSETTING_BAUDRATES
                 ' The wait is 160000 divided by the baud rate tried, so 9600 gives CInt(16.67) =
                 ' 17 ms.
                 limit = CInt(160000 / CInt(buadrate))
@@ -675,7 +675,7 @@ Public Module modSerialport
     End Class
 
     ' investigates for a present pelbelia device on any available comport
-    Private AUTOSETTING_BAURATES As String() = New String() {"9600", "19200", "600", "4800", "2400", "1200", "38400", "57600"}
+    Private AUTOSETTING_BAUDRATES As String() = New String() {"9600", "19200", "600", "4800", "2400", "1200", "38400", "57600"}
     Private AUTOSETTING_SETTINGS As String() = New String() {"7,Even,One,None", "8,None,One,None", "7,Odd,One,None", "7,None,Two,None"}
 
     Public Function modTool_AutoSetupInterface() As TInterfaceSetting()

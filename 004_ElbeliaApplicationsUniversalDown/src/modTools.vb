@@ -75,7 +75,7 @@ Module modTools
             Return String.Empty
         End Try
     End Function
-    Public Function modTools_CovertToDeviceSoftware(ByVal deviceAnswer As String) As String
+    Public Function modTools_ConvertToDeviceSoftware(ByVal deviceAnswer As String) As String
         Dim software As String = String.Empty
         For i As Integer = 1 To 16 Step 2
             software &= modTools_ConvertHexStringToChar(Mid(deviceAnswer, i))
@@ -145,12 +145,12 @@ Module modTools
 
             number = number + 0.0000000001164153218269348
             Dim v As Integer
-            Dim valer As Double = 1
+            Dim digitWeight As Double = 1
             Dim i As Integer
             For i = 3 To 10
-                valer *= 16
-                v = Int(number * valer)
-                number -= v / valer
+                digitWeight *= 16
+                v = Int(number * digitWeight)
+                number -= v / digitWeight
                 hexStr &= Hex(v)
             Next
 

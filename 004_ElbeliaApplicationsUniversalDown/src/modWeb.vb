@@ -3,7 +3,7 @@ Imports System.IO
 
 Module modWeb
     Private Const webFilesLocation As String = "https://www.fw.example/download/Firmware"
-    Private Const serachString As String = "href=""http://www.fw.example/download/Firmware/"
+    Private Const searchString As String = "href=""http://www.fw.example/download/Firmware/"
 
     Public Function modWeb_DownloadFile(ByVal fileType As String) As String
         Dim strContent As String
@@ -26,7 +26,7 @@ Module modWeb
         Dim fileName As String
 
         For Each line As String In allLines
-            HrefPosition = line.IndexOf(serachString)
+            HrefPosition = line.IndexOf(searchString)
             If HrefPosition >= 0 Then
                 fileName = Mid(line, HrefPosition + 47)
                 fileName = Left(fileName, length)

@@ -122,7 +122,7 @@ Public Class rx630
                 End If
             End If
 
-            If rx.cmd_2ndBitAdjustemnt = False Then
+            If rx.cmd_2ndBitAdjustment = False Then
                 VDialog.Show("Failed to execute 2nd Bit Adjustment", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If
@@ -258,7 +258,7 @@ Public Class rx630
     ' Sub:            Bootmode
     ' Beschreibung:   Die Baudrate wird zur Uebertragung daten abgeglichen.
     '*********************************************************************
-    Private Function cmd_2ndBitAdjustemnt() As Boolean
+    Private Function cmd_2ndBitAdjustment() As Boolean
 
         ' Inits
         Dim dataResponce As Integer
@@ -369,10 +369,10 @@ Public Class rx630
         Dim dataTemp As List(Of Byte) = daten.GetRange(0, daten.Count - 1)
 
         ' Check
-        Dim data2 As Byte = CalcSumData(dataTemp.ToArray)
+        Dim calculatedSum As Byte = CalcSumData(dataTemp.ToArray)
 
         ' Compare
-        If data2 <> daten(daten.Count - 1) Then
+        If calculatedSum <> daten(daten.Count - 1) Then
             VDialog.Show("Device Enquiry CRC check failed.")
             Return New List(Of Byte)
         End If

@@ -12,7 +12,7 @@ Public Class LanguageFileTests
     ''' enabled. Returns the destination; messages gets the message boxes the form showed.
     ''' </summary>
     Friend Shared Function ConvertWorkbook(Optional ByVal workbook As String = "language.xlsx", Optional ByRef messages As List(Of String) = Nothing) As String
-        Dim target As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & "." & modLanguage.LANGUAGE_EXTENTION)
+        Dim target As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & "." & modLanguage.LANGUAGE_EXTENSION)
         Dim shown As List(Of String) = Nothing
         RunProgram({"-mode", "@runIntern"},
             Sub(main)

@@ -36,8 +36,8 @@ Public Class StartTests
         RunProgram({},
             Sub(main)
                 selectedDevice = New Dryer(ElbeliaDeviceTyp.XM60)
-                main.LinkLabel_SetInterfaceDeault.Links(0).Enabled = True
-                GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main.LinkLabel_SetInterfaceDeault, {New LinkLabelLinkClickedEventArgs(main.LinkLabel_SetInterfaceDeault.Links(0))})
+                main.LinkLabel_SetInterfaceDefault.Links(0).Enabled = True
+                GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main.LinkLabel_SetInterfaceDefault, {New LinkLabelLinkClickedEventArgs(main.LinkLabel_SetInterfaceDefault.Links(0))})
                 Assert.Equal("/dev/ttyNONE0,600,7,Even,One,None", Global.Elbelia.Applications.UniversalDownload.My.MySettings.Default.serialPortSetting)
                 Assert.Equal("600", main.Label_Device_Baudrate.Text)
             End Sub)

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' VerifyConnectedBalance catches this and returns 0 without showing a dialog.
 ''' </summary>
-Public Class CancelExeption
+Public Class CancelException
 
 	Inherits System.Exception
 
