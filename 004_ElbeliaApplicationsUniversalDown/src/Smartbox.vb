@@ -1,9 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Imports Elbelia.Applications.WindowsGUIComponents.UI
 Imports System.IO
-Imports Elbelia.Library
 Imports LukeSw.Windows.Forms
 
 ''' <summary>

@@ -3,15 +3,9 @@
 Imports Elbelia.Applications.UniversalDownload.modDeclaration
 Imports Elbelia.Applications.UniversalDownload.modLogging
 Imports Elbelia.Applications.UniversalDownload.modSerialport
-Imports Elbelia.Applications.UniversalDownload.modDownload
-Imports Elbelia.Applications.UniversalDownload.modDownload_Firmware
 Imports Elbelia.Applications.UniversalDownload.modTools
-Imports Elbelia.Applications.UniversalDownload.modDownload_EEPROMHex
-Imports Elbelia.Applications.UniversalDownload.modDEBUG
 Imports Elbelia.Applications.UniversalDownload.modDownload_Smartbox
 Imports Elbelia.Applications.UniversalDownload.modLanguage
-Imports Elbelia.Applications.UniversalDownload.modDownload_Language
-Imports Elbelia.Applications.UniversalDownload.modDownload_Report
 Imports System.IO
 Imports System.ComponentModel
 Imports Elbelia.Components.Slieder.Slieder

@@ -1,8 +1,6 @@
 Imports Elbelia.Applications.UniversalDownload.modDeclaration
 Imports Elbelia.Tools.InterfaceForm
 Imports Elbelia.Tools
-Imports Elbelia.General.Hardware
-Imports Elbelia.Applications.WClientInfoTool
 
 Partial Public Class frmUniversalDownload
     Inherits System.Windows.Forms.Form

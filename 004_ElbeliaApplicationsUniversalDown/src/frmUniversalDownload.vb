@@ -1,8 +1,3 @@
-#Region " Imports "
-Imports Elbelia.Interface
-Imports Elbelia.LanguageFiles
-#End Region
-
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmUniversalDownload
     Inherits System.Windows.Forms.Form
