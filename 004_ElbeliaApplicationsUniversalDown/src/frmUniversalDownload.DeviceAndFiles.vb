@@ -152,7 +152,7 @@ Partial Public Class frmUniversalDownload
             If (modSerialport_SendReceiveCommand("" & vbCrLf & "BID", response, 3000, 4)) Then
                 ' Strips the ASCII ACK (6) and NAK (21) control characters so only the text lines
                 ' remain for splitting.
-                response = modTools_RemoveChars(response, Chr(6) & Chr(21))
+                response = modTools_RemoveChars(response, ACK & NACK)
                 Dim lines As String() = response.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
                 ' The third non-empty line carries the software version, the same entry
                 ' frmMain_CheckSelectedDevice reads from archive(2).

@@ -162,7 +162,7 @@ Module modDownload_C161
 
             frmUniversalDownload.Download_SetStatusLine("Waiting for responce of Bootloader " & RecCount.ToString, True)
 
-        Loop Until modSerialport_WaitResponce(400, Responce_Text, "Õ") = 1 Or RecCount <= 0
+        Loop Until modSerialport_WaitResponce(400, Responce_Text, "Õ") = TReturnValue.RT_OK Or RecCount <= 0
         ' Success is decided by an 'Õ' anywhere in the collected text, not by the code returned
         ' from the last wait.
         Bool_ResultOK = (Responce_Text.IndexOf("Õ"c) >= 0)
@@ -250,13 +250,13 @@ Module modDownload_C161
         ' Returns 0 for no answer, 1 when "S" arrived, and 2 for other text. Only 1 counts as
         ' success.
         Select Case modSerialport_WaitResponce(200, Result_Text, "S")
-            Case 0
+            Case TReturnValue.RT_Timeout
                 'No Responce
                 frmUniversalDownload.Download_SetStatusLine("Bootload Error: no acknowlege.", True)
-            Case 1
+            Case TReturnValue.RT_OK
                 frmUniversalDownload.Download_SetStatusLine("Bootload successful.", True)
                 Bool_ResultOK = True
-            Case 2
+            Case TReturnValue.RT_Wrong
                 'Wrong Responce
                 frmUniversalDownload.Download_SetStatusLine("Bootload Error: " & Result_Text, True)
         End Select
@@ -331,7 +331,7 @@ Module modDownload_C161
         modSerialport_Write(Result_Text)
 
         '### SCHRITT 4: Warten auf Download-Ready-Meldung (Handshake)
-        If modSerialport_WaitResponce(4000, Result_Text, "H") <> 1 And Not cancelCurrentAction Then
+        If modSerialport_WaitResponce(4000, Result_Text, "H") <> TReturnValue.RT_OK And Not cancelCurrentAction Then
             BinFileReader.Close()
             Throw New Exception("Handshake Error: Responce was """ & Result_Text & """")
         End If
@@ -377,7 +377,7 @@ Module modDownload_C161
                 'Auf Handshake prüfen, wenn alle 65536 Bytes
                 If (FilePos Mod WAIT_HANDSHAKE_SIZE) = 0 Then
                     Result_Text = String.Empty
-                    If (modSerialport_WaitResponce(10000, Result_Text, "P") <> 1) Then
+                    If (modSerialport_WaitResponce(10000, Result_Text, "P") <> TReturnValue.RT_OK) Then
                         VDialog.Show(frmUniversalDownload, "Communication Error: No Handshake received.", "Communication Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         ' Caught by the Catch below, which logs it and passes it on.
                         Throw New Exception("Handshake Error: Responce was """ & Result_Text & """")
@@ -404,13 +404,13 @@ Module modDownload_C161
             Result_Text = String.Empty
             ' The device must answer with the same "CHK xxxx" text. Any other text gives 2.
             Select Case modSerialport_WaitResponce(10000, Result_Text, FileLen_String)  'Auf Antwort vom Gerät warten
-                Case 0
+                Case TReturnValue.RT_Timeout
                     'Keine Antwort
                     frmUniversalDownload.Download_SetStatusLine("Download Error: no acknowlege.", True)
-                Case 1
+                Case TReturnValue.RT_OK
                     'Empfang erkannt
                     frmUniversalDownload.Download_SetStatusLine("Download successful.", True)
-                Case 2
+                Case TReturnValue.RT_Wrong
                     'Wrong Responce
                     frmUniversalDownload.Download_SetStatusLine(String.Format("Download Error: Checksumme is {0} instead of {1}", Result_Text, FileLen_String), True)
             End Select

@@ -96,7 +96,7 @@ Module modLanguage
             modSerialport_SendLine("ACK1") 'Start (new!) Transfer
 
             'Check if Acknowlege Received
-            If modSerialport_WaitResponce(1000, resp, ChrW(6)) <> TSerialCommandResponce.OK Then
+            If modSerialport_WaitResponce(1000, resp, ACK) <> TSerialCommandResponce.OK Then
                 Throw New Exception("No acknowlege received.")
             End If
 
@@ -284,7 +284,7 @@ Module modLanguage
                     modSerialport_Write(vbCrLf)
 
                     'Check if OK received
-                    If modSerialport_WaitResponce(1000, resp, ChrW(6)) <> TSerialCommandResponce.OK Then
+                    If modSerialport_WaitResponce(1000, resp, ACK) <> TSerialCommandResponce.OK Then
                         Throw New Exception("Communication Error(" & name & place & i + 1 & ").")
                     End If
 

@@ -268,7 +268,7 @@ Public Module modOptions
         If modSerialport_SendReceiveCommand(Chr(13) & Chr(10) & "SISTATE", Antwort, 600, 1) = True Then
 
             ' *** Kommando noch aus Antwort entfernen (auch bis Strichpunkt bzw. Chr(21)) ***
-            Antwort = modTools_RemoveChars(Antwort, Chr(6) & Chr(21))
+            Antwort = modTools_RemoveChars(Antwort, ACK & NACK)
 
             Dim start_idx As Integer = Antwort.IndexOf("SI-STATE")
 
@@ -302,7 +302,7 @@ Public Module modOptions
         If modSerialport_SendReceiveCommand(Chr(13) & Chr(10) & "SIID", Antwort, 600, 2) = True Then
 
             ' *** Kommando noch aus Antwort entfernen (auch bis Strichpunkt bzw. Chr(21)) ***
-            Antwort = modTools_RemoveChars(Antwort, Chr(6) & Chr(21))
+            Antwort = modTools_RemoveChars(Antwort, ACK & NACK)
 
             If Antwort.Length > 0 Then
                 Return Antwort.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -326,7 +326,7 @@ Public Module modOptions
         If modSerialport_SendReceiveCommand(Chr(13) & Chr(10) & "DSSTATE", Antwort, 600, 1) = True Then
 
             ' *** Kommando noch aus Antwort entfernen (auch bis Strichpunkt bzw. Chr(21)) ***
-            Antwort = modTools_RemoveChars(Antwort, Chr(6) & Chr(21))
+            Antwort = modTools_RemoveChars(Antwort, ACK & NACK)
 
             Dim start_idx As Integer = Antwort.IndexOf("DS-STATE")
 
@@ -354,7 +354,7 @@ Public Module modOptions
         If modSerialport_SendReceiveCommand(Chr(13) & Chr(10) & "DSID", Antwort, 600, 2) = True Then
 
             ' *** Kommando noch aus Antwort entfernen (auch bis Strichpunkt bzw. Chr(21)) ***
-            Antwort = modTools_RemoveChars(Antwort, Chr(6) & Chr(21))
+            Antwort = modTools_RemoveChars(Antwort, ACK & NACK)
 
             If Antwort.Length > 0 Then
                 Return Antwort.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -375,7 +375,7 @@ Public Module modOptions
         If modSerialport_SendReceiveCommand("^BID", Antwort, 1000, 3) = True Then
             ' The reply is split on CRLF and on the Chr(21) and Chr(6) markers, and the third
             ' piece is the BID. Fewer than three pieces leave the BID empty.
-            Dim lines() As String = Antwort.Split(New String() {vbCrLf, "" & Chr(21), "" & Chr(6)}, StringSplitOptions.RemoveEmptyEntries)
+            Dim lines() As String = Antwort.Split(New String() {vbCrLf, NACK, ACK}, StringSplitOptions.RemoveEmptyEntries)
 
             If lines.Length > 2 Then
                 BID = lines(2)

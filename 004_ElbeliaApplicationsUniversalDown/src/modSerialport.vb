@@ -215,7 +215,7 @@ Public Module modSerialport
         modSerialport_SendLine(vbNewLine & "ACK1")
         Dim response As String
         response = ""
-        If modSerialport_WaitResponce(500, response, Chr(6)) <> 1 Then
+        If modSerialport_WaitResponce(500, response, ACK) <> TReturnValue.RT_OK Then
             interfaceSetup = TInterfaceSetting.AssignFromString(My.Settings.serialPortSetting)
             modSerialport_ChangeSettings(interfaceSetup)
             modSerialport_SetTransfer = False
@@ -383,7 +383,7 @@ Public Module modSerialport
         Dim read As Integer
 
         wasOpen = modSerialport_isOpen
-        modSerialport_WaitResponce = 0
+        modSerialport_WaitResponce = TReturnValue.RT_Timeout
         If modSerialport_OpenPort() Then
             responce = String.Empty
             tickLimit = timeout + GetTickCount()
@@ -404,16 +404,16 @@ Public Module modSerialport
                     ' searching
                     read = InStr(responce, comparTo, CompareMethod.Text)
                     If read > 0 Then
-                        modSerialport_WaitResponce = 1
+                        modSerialport_WaitResponce = TReturnValue.RT_OK
                         Exit Do
                     End If
                 End If
             Loop Until GetTickCount() >= tickLimit
 
             ' Returns 0 also when the port cannot be opened.
-            If modSerialport_WaitResponce = 0 Then
+            If modSerialport_WaitResponce = TReturnValue.RT_Timeout Then
                 ' no expected responce
-                If Not responce = String.Empty Then modSerialport_WaitResponce = 2
+                If Not responce = String.Empty Then modSerialport_WaitResponce = TReturnValue.RT_Wrong
             End If
 
         End If
@@ -465,7 +465,7 @@ Public Module modSerialport
         If modSerialport_OpenPort() Then
             modSerialport_ReadAllBytes() ' clear the buffer for new data
             modSerialport_SendLine(line)                ' send the command to the serialport
-            modSerialport_SendLineReceiveAck = (modSerialport_WaitResponce(timeout_ms, answer, Chr(6)) = 1)
+            modSerialport_SendLineReceiveAck = (modSerialport_WaitResponce(timeout_ms, answer, ACK) = TReturnValue.RT_OK)
         End If
         If Not wasOpen Then modSerialport_ClosePort()
     End Function
@@ -554,7 +554,7 @@ Public Module modSerialport
         ' Up to 4 lines are awaited for 4000 ms. ACK and NAK characters are removed and empty
         ' lines dropped. An empty array means no answer.
         If modSerialport_SendReceiveCommand(vbNewLine & "BID", answer, 4000, 4) Then
-            answer = modTools_RemoveChars(answer, Chr(6) & Chr(21))
+            answer = modTools_RemoveChars(answer, ACK & NACK)
             If answer.Length > 0 Then
                 Return answer.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries)
             End If
