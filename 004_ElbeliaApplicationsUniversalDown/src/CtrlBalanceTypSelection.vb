@@ -9,8 +9,8 @@ Public Class CtrlBalanceTypSelection
     ''' enum: V850, 51, 161, RX.
     ''' </summary>
     Private processorInfoText() As String = _
-        {My.Resources.CTRL_BALACE_TYPE_INFO_V850, My.Resources.CTRL_BALACE_TYPE_INFO_51, _
-         My.Resources.CTRL_BALACE_TYPE_INFO_161, My.Resources.CTRL_BALANCE_TYPE_INFO_RX}
+        {My.Resources.CTRL_BALANCE_TYPE_INFO_V850, My.Resources.CTRL_BALANCE_TYPE_INFO_51, _
+         My.Resources.CTRL_BALANCE_TYPE_INFO_161, My.Resources.CTRL_BALANCE_TYPE_INFO_RX}
 
 #Region "Properties"
     Public ReadOnly Property optionsSelected() As TDeviceOptions

@@ -103,13 +103,13 @@ Public Class Dryer
             ' and ends in the port error dialog.
             If modSerialport_SendReceiveCommand("BID", info, 2000, 3) Then
                 If info.Length > 10 Then
-                    Dim tmp As String() = info.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries)
-                    softwareCode = tmp(2)
+                    Dim bidLines As String() = info.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries)
+                    softwareCode = bidLines(2)
                 End If
             ElseIf modSerialport_SendReceiveCommand("#BID", info, 2000, 3) Then
                 If info(0) = "#" Then
-                    Dim tmp As String() = info.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries)
-                    softwareCode = Mid(tmp(2), 2)
+                    Dim bidLines As String() = info.Split(New String() {vbNewLine}, StringSplitOptions.RemoveEmptyEntries)
+                    softwareCode = Mid(bidLines(2), 2)
                 Else
                     If info.Length > 10 Then
                         smartbox_connected = True

@@ -169,8 +169,8 @@ Public MustInherit Class ElbeliaDevice
         Dim ret As String = String.Empty
         If modSerialport_SendReceiveCommand("STATE", ret, 1000, 1) Then
             If ret.IndexOf("STATE") >= 0 Then
-                Dim tmp = Mid(ret, 7).Split(New String() {" ", vbNewLine}, StringSplitOptions.RemoveEmptyEntries)
-                Dim retByte As Byte = CByte("&H" & tmp(0))
+                Dim stateFields = Mid(ret, 7).Split(New String() {" ", vbNewLine}, StringSplitOptions.RemoveEmptyEntries)
+                Dim retByte As Byte = CByte("&H" & stateFields(0))
                 Return retByte
             End If
         End If

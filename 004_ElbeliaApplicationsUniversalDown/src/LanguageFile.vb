@@ -115,7 +115,7 @@ Public Class LanguageFile
 				If CStr(.Tables("Position").Rows(1)(i)) = "4" Then
 					languages.Add(Convert_FromCyrillic(col))
 				Else
-					languages.Add(CStr(.Tables("Position").Rows(0)(i)))
+					languages.Add(col)
 				End If
 
 			Next

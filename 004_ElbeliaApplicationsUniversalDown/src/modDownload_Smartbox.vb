@@ -72,7 +72,6 @@ Module modDownload_Smartbox
     ''' <returns></returns>
     ''' <remarks>bid can be an empty string ""</remarks>
     Public Function modSmartbox_CheckSmartboxConnected(ByRef bid As String) As Boolean
-        Dim return_Bool As Boolean
         Dim BID_Answer As String
         Dim BID_StringArray As String()
 

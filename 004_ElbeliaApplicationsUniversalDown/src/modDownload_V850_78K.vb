@@ -591,7 +591,6 @@ Module modDownload_V850_78K
         Dim readBytes As Long = 0
         Dim filesize As Integer = 0
         Dim answer As String = String.Empty
-        Dim length As Integer
         Dim startTick As Integer
         status = TStatus_V850_78K.STATUS_UNKOWNERROR
         Try

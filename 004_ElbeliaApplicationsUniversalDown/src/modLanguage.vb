@@ -69,7 +69,6 @@ Module modLanguage
 
             Dim resp As String
             Dim lastPosition As Integer
-            Dim positionCount As Integer
             Dim i As Integer
 
             'Init

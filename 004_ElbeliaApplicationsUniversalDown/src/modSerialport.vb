@@ -28,10 +28,8 @@ Public Module modSerialport
             Return port.BaudRate
         End Get
         Set(value As Integer)
-            Dim tempbaudrate As Integer
             Dim OpenBefore As Boolean = modSerialport_isOpen
             modSerialport_ClosePort()
-            tempbaudrate = baudrate
             port.BaudRate = value
             ' Reopening passes True, so a failure to reopen surfaces as an exception instead of a
             ' silent False.

@@ -142,21 +142,21 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend ReadOnly Property CTRL_BALACE_TYPE_INFO_V850() As String
+        Friend ReadOnly Property CTRL_BALANCE_TYPE_INFO_V850() As String
             Get
-                Return ResourceManager.GetString("CTRL_BALACE_TYPE_INFO_V850", resourceCulture)
+                Return ResourceManager.GetString("CTRL_BALANCE_TYPE_INFO_V850", resourceCulture)
             End Get
         End Property
 
-        Friend ReadOnly Property CTRL_BALACE_TYPE_INFO_51() As String
+        Friend ReadOnly Property CTRL_BALANCE_TYPE_INFO_51() As String
             Get
-                Return ResourceManager.GetString("CTRL_BALACE_TYPE_INFO_51", resourceCulture)
+                Return ResourceManager.GetString("CTRL_BALANCE_TYPE_INFO_51", resourceCulture)
             End Get
         End Property
 
-        Friend ReadOnly Property CTRL_BALACE_TYPE_INFO_161() As String
+        Friend ReadOnly Property CTRL_BALANCE_TYPE_INFO_161() As String
             Get
-                Return ResourceManager.GetString("CTRL_BALACE_TYPE_INFO_161", resourceCulture)
+                Return ResourceManager.GetString("CTRL_BALANCE_TYPE_INFO_161", resourceCulture)
             End Get
         End Property
 
