@@ -41,7 +41,7 @@ Partial Class CtrlBalanceTypSelection
         Me.CheckBox_HeatingUnit = New System.Windows.Forms.CheckBox()
         Me.Label_HeatingUnit = New System.Windows.Forms.Label()
         Me.Panel_SlideIn = New System.Windows.Forms.Panel()
-        Me.GroupBox_SliedinFrequenz = New System.Windows.Forms.GroupBox()
+        Me.GroupBox_SlideInFrequency = New System.Windows.Forms.GroupBox()
         Me.RadioButton_20mhz = New System.Windows.Forms.RadioButton()
         Me.RadioButton_10mhz = New System.Windows.Forms.RadioButton()
         Me.CheckBox_SlideIn = New System.Windows.Forms.CheckBox()
@@ -61,7 +61,7 @@ Partial Class CtrlBalanceTypSelection
         Me.Panel_Loadcell.SuspendLayout()
         Me.Panel_HeatingUnit.SuspendLayout()
         Me.Panel_SlideIn.SuspendLayout()
-        Me.GroupBox_SliedinFrequenz.SuspendLayout()
+        Me.GroupBox_SlideInFrequency.SuspendLayout()
         Me.Panel_Draftshield.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -289,7 +289,7 @@ Partial Class CtrlBalanceTypSelection
         '
         'Panel_SlideIn
         '
-        Me.Panel_SlideIn.Controls.Add(Me.GroupBox_SliedinFrequenz)
+        Me.Panel_SlideIn.Controls.Add(Me.GroupBox_SlideInFrequency)
         Me.Panel_SlideIn.Controls.Add(Me.CheckBox_SlideIn)
         Me.Panel_SlideIn.Controls.Add(Me.Label_SlideIn)
         Me.Panel_SlideIn.Dock = System.Windows.Forms.DockStyle.Top
@@ -298,16 +298,16 @@ Partial Class CtrlBalanceTypSelection
         Me.Panel_SlideIn.Size = New System.Drawing.Size(183, 93)
         Me.Panel_SlideIn.TabIndex = 9
         '
-        'GroupBox_SliedinFrequenz
+        'GroupBox_SlideInFrequency
         '
-        Me.GroupBox_SliedinFrequenz.Controls.Add(Me.RadioButton_20mhz)
-        Me.GroupBox_SliedinFrequenz.Controls.Add(Me.RadioButton_10mhz)
-        Me.GroupBox_SliedinFrequenz.Location = New System.Drawing.Point(3, 38)
-        Me.GroupBox_SliedinFrequenz.Name = "GroupBox_SliedinFrequenz"
-        Me.GroupBox_SliedinFrequenz.Size = New System.Drawing.Size(167, 36)
-        Me.GroupBox_SliedinFrequenz.TabIndex = 2
-        Me.GroupBox_SliedinFrequenz.TabStop = False
-        Me.GroupBox_SliedinFrequenz.Text = "Frequency"
+        Me.GroupBox_SlideInFrequency.Controls.Add(Me.RadioButton_20mhz)
+        Me.GroupBox_SlideInFrequency.Controls.Add(Me.RadioButton_10mhz)
+        Me.GroupBox_SlideInFrequency.Location = New System.Drawing.Point(3, 38)
+        Me.GroupBox_SlideInFrequency.Name = "GroupBox_SlideInFrequency"
+        Me.GroupBox_SlideInFrequency.Size = New System.Drawing.Size(167, 36)
+        Me.GroupBox_SlideInFrequency.TabIndex = 2
+        Me.GroupBox_SlideInFrequency.TabStop = False
+        Me.GroupBox_SlideInFrequency.Text = "Frequency"
         '
         'RadioButton_20mhz
         '
@@ -407,8 +407,8 @@ Partial Class CtrlBalanceTypSelection
         Me.Panel_HeatingUnit.PerformLayout()
         Me.Panel_SlideIn.ResumeLayout(False)
         Me.Panel_SlideIn.PerformLayout()
-        Me.GroupBox_SliedinFrequenz.ResumeLayout(False)
-        Me.GroupBox_SliedinFrequenz.PerformLayout()
+        Me.GroupBox_SlideInFrequency.ResumeLayout(False)
+        Me.GroupBox_SlideInFrequency.PerformLayout()
         Me.Panel_Draftshield.ResumeLayout(False)
         Me.Panel_Draftshield.PerformLayout()
         Me.ResumeLayout(False)
@@ -436,7 +436,7 @@ Partial Class CtrlBalanceTypSelection
     Friend WithEvents Panel_SlideIn As System.Windows.Forms.Panel
     Friend WithEvents CheckBox_SlideIn As System.Windows.Forms.CheckBox
     Friend WithEvents Label_SlideIn As System.Windows.Forms.Label
-    Friend WithEvents GroupBox_SliedinFrequenz As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_SlideInFrequency As System.Windows.Forms.GroupBox
     Friend WithEvents RadioButton_10mhz As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton_20mhz As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton_rx As System.Windows.Forms.RadioButton

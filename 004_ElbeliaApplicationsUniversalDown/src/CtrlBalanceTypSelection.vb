@@ -46,18 +46,18 @@ Public Class CtrlBalanceTypSelection
         CheckBox_HeatingUnit.CheckedChanged, CheckBox_Loadcell.CheckedChanged
         If TypeOf (sender) Is Windows.Forms.RadioButton Then
             ' Each Checked change in ResetOptions raises this handler again for that box, and that
-            ' re-entry rebuilds deviceOptions through SetSeletedOptions.
+            ' re-entry rebuilds deviceOptions through SetSelectedOptions.
             ResetOptions()
-            SetSeletedProcessor(CType(sender, Windows.Forms.RadioButton))
+            SetSelectedProcessor(CType(sender, Windows.Forms.RadioButton))
             Update_Processor_Info()
         Else
-            SetSeletedOptions()
+            SetSelectedOptions()
         End If
         Update_Form_View()
     End Sub
 
-#Region "Processor Seletion"
-    Private Sub SetSeletedProcessor(ByVal rb As System.Windows.Forms.RadioButton)
+#Region "Processor Selection"
+    Private Sub SetSelectedProcessor(ByVal rb As System.Windows.Forms.RadioButton)
         Select Case rb.Name
             Case "RadioButton_V850"
                 deviceProcessorTyp = TProcessor.Processor_V850
@@ -74,7 +74,7 @@ Public Class CtrlBalanceTypSelection
     End Sub
 #End Region
 
-#Region "Options Seletion"
+#Region "Options Selection"
     ''' <summary>
     ''' Draftshield, slide-in and heating unit are allowed only on V850, and loadcell only on the
     ''' other processors. Loadcell excludes all three, and draftshield and heating unit exclude each
@@ -84,7 +84,7 @@ Public Class CtrlBalanceTypSelection
         Me.Panel_Draftshield.Enabled = Not CheckBox_HeatingUnit.Checked And Not CheckBox_Loadcell.Checked _
             And RadioButton_V850.Checked
         Me.Panel_SlideIn.Enabled = Not CheckBox_Loadcell.Checked And RadioButton_V850.Checked
-        Me.GroupBox_SliedinFrequenz.Enabled = Panel_SlideIn.Enabled And CheckBox_SlideIn.Checked
+        Me.GroupBox_SlideInFrequency.Enabled = Panel_SlideIn.Enabled And CheckBox_SlideIn.Checked
 
         Me.Panel_HeatingUnit.Enabled = Not CheckBox_Draftshield.Checked And Not CheckBox_Loadcell.Checked _
             And RadioButton_V850.Checked
@@ -101,7 +101,7 @@ Public Class CtrlBalanceTypSelection
         CheckBox_HeatingUnit.Checked = CheckBox_HeatingUnit.Checked And RadioButton_V850.Checked
         CheckBox_Loadcell.Checked = CheckBox_Loadcell.Checked And Not RadioButton_V850.Checked
     End Sub
-    Private Sub SetSeletedOptions()
+    Private Sub SetSelectedOptions()
         ' Rebuilt from scratch so an unticked box drops its flag.
         deviceOptions = TDeviceOptions.NONE
         If (CheckBox_Draftshield.Checked) Then

@@ -159,8 +159,8 @@ Public Class SRecFile
     ''' last with 88 data bytes and 168 bytes of FF. The loop runs at least once, so an empty
     ''' section still yields one all-FF packet.
     ''' </summary>
-    Private Sub CreatePacketsFromSection(ByRef section As List(Of Byte), ByVal startAdresse As Integer)
-        Dim address As Integer = startAdresse
+    Private Sub CreatePacketsFromSection(ByRef section As List(Of Byte), ByVal startAddress As Integer)
+        Dim address As Integer = startAddress
 
         Do
             Dim bytesToRead As Integer = m_packetSize
@@ -170,7 +170,7 @@ Public Class SRecFile
             Dim bytes() As Byte = section.GetRange(0, bytesToRead).ToArray()
 
             Dim p As New SRecPacket(m_packetSize)
-            p.Adress = address
+            p.Address = address
             p.AddData(bytes)
             p.Finish()
 

@@ -15,14 +15,14 @@ Public Class SRecPacket
         MyClass.New(-1, New Byte() {}, packetSize)
     End Sub
 
-    Public Sub New(ByVal adress As Integer, ByVal data() As Byte, Optional ByVal packetSize As Integer = 256)
+    Public Sub New(ByVal address As Integer, ByVal data() As Byte, Optional ByVal packetSize As Integer = 256)
         m_packetSize = packetSize
-        m_address = adress
+        m_address = address
         m_data = New List(Of Byte)
         m_data.AddRange(data)
     End Sub
 
-    Public Property Adress() As Integer
+    Public Property Address() As Integer
         Get
             Return m_address
         End Get

@@ -518,7 +518,7 @@ Partial Public Class frmUniversalDownload
             Label_Draftshield_Loc.Text = draftshield_Binary.Path
         End If
 
-        Panel_DrafshieldFileInfo.Visible = Not b
+        Panel_DraftshieldFileInfo.Visible = Not b
         Label_Draftshield_NoFile.Visible = b
     End Sub
 

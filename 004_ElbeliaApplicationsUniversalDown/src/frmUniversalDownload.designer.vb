@@ -107,7 +107,7 @@ Partial Class frmUniversalDownload
         Me.DropDownPanel_Draftshield = New Elbelia.Components.DropDownPanel.DropDownPanel()
         Me.Label_Draftshield_NoFile = New System.Windows.Forms.Label()
         Me.Button_DraftshieldLocal = New System.Windows.Forms.Button()
-        Me.Panel_DrafshieldFileInfo = New System.Windows.Forms.Panel()
+        Me.Panel_DraftshieldFileInfo = New System.Windows.Forms.Panel()
         Me.Label_Draftshield_Loc = New System.Windows.Forms.Label()
         Me.Label_Draftshield_Size = New System.Windows.Forms.Label()
         Me.Label_Draftshield_Name = New System.Windows.Forms.Label()
@@ -190,7 +190,7 @@ Partial Class frmUniversalDownload
         Me.Panel_DryerUnit_FileInfo.SuspendLayout()
         Me.DropDownPanel_Draftshield.DropDownPanel.SuspendLayout()
         Me.DropDownPanel_Draftshield.SuspendLayout()
-        Me.Panel_DrafshieldFileInfo.SuspendLayout()
+        Me.Panel_DraftshieldFileInfo.SuspendLayout()
         Me.DropDownPanel_SlideInModul.DropDownPanel.SuspendLayout()
         Me.DropDownPanel_SlideInModul.SuspendLayout()
         Me.Panel_SlideInFileInfo.SuspendLayout()
@@ -1295,7 +1295,7 @@ Partial Class frmUniversalDownload
         Me.DropDownPanel_Draftshield.DropDownPanel.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.DropDownPanel_Draftshield.DropDownPanel.Controls.Add(Me.Label_Draftshield_NoFile)
         Me.DropDownPanel_Draftshield.DropDownPanel.Controls.Add(Me.Button_DraftshieldLocal)
-        Me.DropDownPanel_Draftshield.DropDownPanel.Controls.Add(Me.Panel_DrafshieldFileInfo)
+        Me.DropDownPanel_Draftshield.DropDownPanel.Controls.Add(Me.Panel_DraftshieldFileInfo)
         Me.DropDownPanel_Draftshield.DropDownPanel.Controls.Add(Me.CheckBox_DraftshieldWeb)
         Me.DropDownPanel_Draftshield.DropDownPanel.Dock = System.Windows.Forms.DockStyle.Top
         Me.DropDownPanel_Draftshield.DropDownPanel.Location = New System.Drawing.Point(0, 25)
@@ -1334,19 +1334,19 @@ Partial Class frmUniversalDownload
         Me.ToolTip_ControlInformation.SetToolTip(Me.Button_DraftshieldLocal, "Open File")
         Me.Button_DraftshieldLocal.UseVisualStyleBackColor = True
         '
-        'Panel_DrafshieldFileInfo
+        'Panel_DraftshieldFileInfo
         '
-        Me.Panel_DrafshieldFileInfo.Controls.Add(Me.Label_Draftshield_Loc)
-        Me.Panel_DrafshieldFileInfo.Controls.Add(Me.Label_Draftshield_Size)
-        Me.Panel_DrafshieldFileInfo.Controls.Add(Me.Label_Draftshield_Name)
-        Me.Panel_DrafshieldFileInfo.Controls.Add(Me.Label_DraftshieldFileLoc)
-        Me.Panel_DrafshieldFileInfo.Controls.Add(Me.Label_DraftshieldFilesize)
-        Me.Panel_DrafshieldFileInfo.Controls.Add(Me.Label_DraftshieldFilename)
-        Me.Panel_DrafshieldFileInfo.Dock = System.Windows.Forms.DockStyle.Right
-        Me.Panel_DrafshieldFileInfo.Location = New System.Drawing.Point(159, 0)
-        Me.Panel_DrafshieldFileInfo.Name = "Panel_DrafshieldFileInfo"
-        Me.Panel_DrafshieldFileInfo.Size = New System.Drawing.Size(367, 71)
-        Me.Panel_DrafshieldFileInfo.TabIndex = 11
+        Me.Panel_DraftshieldFileInfo.Controls.Add(Me.Label_Draftshield_Loc)
+        Me.Panel_DraftshieldFileInfo.Controls.Add(Me.Label_Draftshield_Size)
+        Me.Panel_DraftshieldFileInfo.Controls.Add(Me.Label_Draftshield_Name)
+        Me.Panel_DraftshieldFileInfo.Controls.Add(Me.Label_DraftshieldFileLoc)
+        Me.Panel_DraftshieldFileInfo.Controls.Add(Me.Label_DraftshieldFilesize)
+        Me.Panel_DraftshieldFileInfo.Controls.Add(Me.Label_DraftshieldFilename)
+        Me.Panel_DraftshieldFileInfo.Dock = System.Windows.Forms.DockStyle.Right
+        Me.Panel_DraftshieldFileInfo.Location = New System.Drawing.Point(159, 0)
+        Me.Panel_DraftshieldFileInfo.Name = "Panel_DraftshieldFileInfo"
+        Me.Panel_DraftshieldFileInfo.Size = New System.Drawing.Size(367, 71)
+        Me.Panel_DraftshieldFileInfo.TabIndex = 11
         '
         'Label_Draftshield_Loc
         '
@@ -2006,8 +2006,8 @@ Partial Class frmUniversalDownload
         Me.DropDownPanel_Draftshield.DropDownPanel.ResumeLayout(False)
         Me.DropDownPanel_Draftshield.DropDownPanel.PerformLayout()
         Me.DropDownPanel_Draftshield.ResumeLayout(False)
-        Me.Panel_DrafshieldFileInfo.ResumeLayout(False)
-        Me.Panel_DrafshieldFileInfo.PerformLayout()
+        Me.Panel_DraftshieldFileInfo.ResumeLayout(False)
+        Me.Panel_DraftshieldFileInfo.PerformLayout()
         Me.DropDownPanel_SlideInModul.DropDownPanel.ResumeLayout(False)
         Me.DropDownPanel_SlideInModul.DropDownPanel.PerformLayout()
         Me.DropDownPanel_SlideInModul.ResumeLayout(False)

@@ -123,7 +123,7 @@ Partial Public Class frmUniversalDownload
     Friend WithEvents Label_SlideIn_NoFile As System.Windows.Forms.Label
     Friend WithEvents Label_Draftshield_NoFile As System.Windows.Forms.Label
     Friend WithEvents Button_DraftshieldLocal As System.Windows.Forms.Button
-    Friend WithEvents Panel_DrafshieldFileInfo As System.Windows.Forms.Panel
+    Friend WithEvents Panel_DraftshieldFileInfo As System.Windows.Forms.Panel
     Friend WithEvents Label_Draftshield_Loc As System.Windows.Forms.Label
     Friend WithEvents Label_Draftshield_Size As System.Windows.Forms.Label
     Friend WithEvents Label_Draftshield_Name As System.Windows.Forms.Label

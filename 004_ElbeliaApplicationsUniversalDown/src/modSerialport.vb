@@ -618,7 +618,7 @@ Public Module modSerialport
         Public Sub isDeviceConnected()
             Dim setup As TInterfaceSetting
             Dim limit As Integer = 0
-            Dim buadrate As String
+            Dim baud As String
             Dim parity As String
             Dim settings As String
             Dim answer As String
@@ -632,16 +632,16 @@ Public Module modSerialport
             startTime = GetTickCount()
             ' Combinations are tried in the order of AUTOSETTING_BAUDRATES, then
             ' AUTOSETTING_SETTINGS, so earlier entries win.
-            For Each buadrate In AUTOSETTING_BAUDRATES
+            For Each baud In AUTOSETTING_BAUDRATES
                 ' The wait is 160000 divided by the baud rate tried, so 9600 gives CInt(16.67) =
                 ' 17 ms.
-                limit = CInt(160000 / CInt(buadrate))
+                limit = CInt(160000 / CInt(baud))
                 sp.ReadTimeout = limit + 500 ' 1, 1st as tolerance
                 For Each parity In AUTOSETTING_SETTINGS
                     ' Any failure, such as a ReadLine timeout with no answer, just moves on to the
                     ' next combination. Finally closes the port after every attempt.
                     Try
-                        settings = String.Format("{0},{1},{2}", sp.PortName, buadrate, parity)
+                        settings = String.Format("{0},{1},{2}", sp.PortName, baud, parity)
                         setup = TInterfaceSetting.AssignFromString(settings)
                         setup.AssignToSerialport(sp)
                         sp.Open()

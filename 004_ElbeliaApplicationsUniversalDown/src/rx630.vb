@@ -532,14 +532,14 @@ Public Class rx630
         frmUniversalDownload.Download_SetStatusLine("Downloading...", True)
         frmUniversalDownload.Download_InitProgressbar(totalLines, 1, ProgressBarStyle.Blocks)
         For Each line As SRecPacket In file
-            Dim adress As Byte() = BitConverter.GetBytes(line.Adress)
+            Dim addressBytes As Byte() = BitConverter.GetBytes(line.Address)
             ' BitConverter gives the low byte first on the little-endian platform, and reversing
             ' puts the high byte first. Example: FFF80000h is sent as FF F8 00 00. Only four bytes
-            ' are copied, so Adress must be a 32-bit value.
-            Array.Reverse(adress)
+            ' are copied, so Address must be a 32-bit value.
+            Array.Reverse(addressBytes)
 
             ' adresse eintragen
-            Array.Copy(adress, 0, Me.CMD_Program, 1, 4)
+            Array.Copy(addressBytes, 0, Me.CMD_Program, 1, 4)
             ' daten eintragen
             Array.Copy(line.Data, 0, Me.CMD_Program, 5, line.Data.Length)
             ' CRC Eintragung
