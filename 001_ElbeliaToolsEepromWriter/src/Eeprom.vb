@@ -261,9 +261,9 @@ Public Class Eeprom
   ''' <param name="data">reference to class which contains the bid from device</param>
   Private Function ReadEepromBid(ByRef data As EepromData) As Boolean
     RaiseEvent UpdateInfoText("Read ID...")
-    Dim tmp_bid As BID = ReadBIDFromDevice()
-    If tmp_bid Is Nothing Then Return False
-    data.Bid = tmp_bid
+    Dim deviceBid As BID = ReadBIDFromDevice()
+    If deviceBid Is Nothing Then Return False
+    data.Bid = deviceBid
 
     'end of reading
     Return True

@@ -218,7 +218,7 @@ Public Class EepromData
     Dim byteInfo As Integer
 
     Try
-      For tmp As Integer = 0 To 1
+      For headerLine As Integer = 0 To 1
         'wenn sich in der zweiten zeile werte befinden, muss der Streampointer auf die
         'Position zurückgerollt werden
         If Not stream.BaseStream.ReadByte = &H20 Then
@@ -264,9 +264,9 @@ StartReading:
       ' There are 16 blocks of 64 bytes each, 1024 in total. A short read leaves the rest of a
       ' block at zero.
       For address As Integer = 0 To 1023 Step 64
-        Dim tmp_byte(63) As Byte
-        stream.BaseStream.Read(tmp_byte, 0, 64)
-        Dim es As New EepromString(tmp_byte)
+        Dim blockBytes(63) As Byte
+        stream.BaseStream.Read(blockBytes, 0, 64)
+        Dim es As New EepromString(blockBytes)
         Me.data.Enqueue(es)
       Next
       Return True
