@@ -123,10 +123,10 @@ Public Class Device320
 			'' commandline balance
 
 			' Change the serialport settings to default possible settings
-			Dim tmpIFSetting As New TInterfaceSetting(sp.PortName, 19200, 8, IO.Ports.Parity.None, IO.Ports.StopBits.One, IO.Ports.Handshake.None)
+			Dim probeSetting As New TInterfaceSetting(sp.PortName, 19200, 8, IO.Ports.Parity.None, IO.Ports.StopBits.One, IO.Ports.Handshake.None)
 			' Command-line balances are probed at 19200 baud, 8 data bits, no parity and one stop
 			' bit.
-			modSerialport_ChangeSettings(tmpIFSetting, TPortChangeOptions.None)
+			modSerialport_ChangeSettings(probeSetting, TPortChangeOptions.None)
 
 			' Clean the command input of the balance
 			modSerialport_SendLine(vbNewLine)
@@ -146,7 +146,7 @@ Public Class Device320
 			End If
 
 			' Reset changes to serialportsettings when no balance was found
-			If balanceVersion = String.Empty Then modSerialport_ChangeSettings(tmpIFSetting, TPortChangeOptions.Restore)
+			If balanceVersion = String.Empty Then modSerialport_ChangeSettings(probeSetting, TPortChangeOptions.Restore)
 
 		Catch ocEx As CancelException
 			Return 0

@@ -39,7 +39,7 @@ Module modDownload_51
         Dim fileSize128 As Long = -1
         Dim cmdString As String
 
-        Dim tmpFileSize As Long
+        Dim roundedSize As Long
 
         If Not modSerialport_OpenPort(False) Then
             Throw New Exception("Could not open Port.")
@@ -110,29 +110,29 @@ Module modDownload_51
 
         ' Rounds the size up to a multiple of 128. Example: 1000 bytes gives 1000 Mod 128 = 104,
         ' then 1000 + 24 = 1024, sent as "WFADDR 0 400".
-        tmpFileSize = file.Filesize Mod 128
+        roundedSize = file.Filesize Mod 128
 
-        If tmpFileSize = 0 Then
-            tmpFileSize = file.Filesize
+        If roundedSize = 0 Then
+            roundedSize = file.Filesize
         Else
-            tmpFileSize = 128 - tmpFileSize
-            tmpFileSize = tmpFileSize + file.Filesize
+            roundedSize = 128 - roundedSize
+            roundedSize = roundedSize + file.Filesize
         End If
 
 
         modSerialport_ReadAllBytes()
 
         'Construct command line to prepare device to erase and write eeprom
-        cmdString = String.Format("WFADDR 0 {0}", Hex(tmpFileSize))
+        cmdString = String.Format("WFADDR 0 {0}", Hex(roundedSize))
 
         fullAns = String.Empty
         modSerialport_SendLine(cmdString)
 
         ' Without "WRITE OK" within 3000 ms the function returns -1.
         If modSerialport_WaitResponce(3000, fullAns, "WRITE OK") = TReturnValue.RT_OK Then
-            fileSize128 = tmpFileSize
+            fileSize128 = roundedSize
         Else
-            modLogging_WriteToLog("Bad Answer on 51 Prepare Donwload." & vbCrLf & String.Format("Size128: 0x{0}  Filesize:  {1} Answer: {2}", Hex(tmpFileSize), file.Filesize, fullAns), TraceEventType.Error)
+            modLogging_WriteToLog("Bad Answer on 51 Prepare Donwload." & vbCrLf & String.Format("Size128: 0x{0}  Filesize:  {1} Answer: {2}", Hex(roundedSize), file.Filesize, fullAns), TraceEventType.Error)
         End If
 
         Return fileSize128
@@ -159,7 +159,7 @@ Module modDownload_51
         Try
             Dim time_start As Integer = GetTickCount()
             Dim index As Long = 0
-            Dim tmpSize As Long = 0
+            Dim sentBytes As Long = 0
 
             'Write file to device
             While index < file.Filesize
@@ -170,7 +170,7 @@ Module modDownload_51
                 Dim bt As Byte
                 ' The stream position drives both the loop end and the progress.
                 index = binaryReader.BaseStream.Position
-                tmpSize += 128
+                sentBytes += 128
 
                 'Increase Checksum
                 For Each bt In buffer
@@ -183,7 +183,7 @@ Module modDownload_51
 
                 'SetTimeleft and byte-status
                 frmUniversalDownload.Download_SetTimeRemain(CInt((fileSize128 - index) * ((GetTickCount() - time_start) / 1000) / index), True)
-                frmUniversalDownload.Download_SetByteStatus(String.Format("{0}/{1} Byte", tmpSize, fileSize128), True)
+                frmUniversalDownload.Download_SetByteStatus(String.Format("{0}/{1} Byte", sentBytes, fileSize128), True)
                 frmUniversalDownload.Download_ProgressBar_SetProgress(index)
 
                 ' Exit Try runs Finally and then the device restart and the baud reset below.
@@ -191,22 +191,22 @@ Module modDownload_51
             End While
 
             'Calculate checksum
-            Dim tmp_crc As String = Hex(checkSum)
+            Dim checkLine As String = Hex(checkSum)
 
             ' Padding to eight hex digits makes characters 5 to 8 the low 16 bits. Example:
             ' 0x1A2B3C becomes "001A2B3C", giving "CHK 2B3C".
-            While tmp_crc.Length < 8
-                tmp_crc = "0" & tmp_crc
+            While checkLine.Length < 8
+                checkLine = "0" & checkLine
             End While
 
-            tmp_crc = "CHK " & Mid(tmp_crc, 5, 4) & vbCrLf
+            checkLine = "CHK " & Mid(checkLine, 5, 4) & vbCrLf
 
             frmUniversalDownload.Download_SetStatusLine("Waiting for acknowlege...", True)
 
             'Read answer from device
             Dim answer As String = String.Empty
             ' The device must echo exactly this checksum line within 5000 ms.
-            Dim retWait As TReturnValue = modSerialport_WaitResponce(5000, answer, tmp_crc)
+            Dim retWait As TReturnValue = modSerialport_WaitResponce(5000, answer, checkLine)
 
             Select Case retWait
                 Case TReturnValue.RT_Timeout
@@ -214,7 +214,7 @@ Module modDownload_51
                     Throw New Exception("No acknowlege from Device.")
                 Case TReturnValue.RT_Wrong
                     frmUniversalDownload.Download_FinishedTask("Download failed.")
-                    Throw New Exception(String.Format("Wrong checksumme.(Expect: {0} instead of {1}).", answer, tmp_crc))
+                    Throw New Exception(String.Format("Wrong checksumme.(Expect: {0} instead of {1}).", answer, checkLine))
                 Case TReturnValue.RT_OK
                     frmUniversalDownload.Download_FinishedTask("Download sucessful.")
             End Select

@@ -45,11 +45,11 @@ Public Module modLogging
     ''' before datum.
     ''' </summary>
     Private Sub Clear_LogFolderUntil(ByVal datum As DateTime)
-        Dim filetmp As New System.IO.FileInfo(My.Application.Log.DefaultFileLogWriter.FullLogFileName)
-        Dim tmppath As IO.DirectoryInfo = filetmp.Directory
-        For Each tmpfile As IO.FileInfo In tmppath.GetFiles("*.log", IO.SearchOption.TopDirectoryOnly)
-            If tmpfile.LastWriteTime < datum Then
-                tmpfile.Delete()
+        Dim currentLog As New System.IO.FileInfo(My.Application.Log.DefaultFileLogWriter.FullLogFileName)
+        Dim logDirectory As IO.DirectoryInfo = currentLog.Directory
+        For Each oldLog As IO.FileInfo In logDirectory.GetFiles("*.log", IO.SearchOption.TopDirectoryOnly)
+            If oldLog.LastWriteTime < datum Then
+                oldLog.Delete()
             End If
         Next
     End Sub

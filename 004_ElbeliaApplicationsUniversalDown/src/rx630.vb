@@ -600,8 +600,7 @@ Public Class rx630
 
             ' "X2" on a negative Integer yields all eight hex digits, so only the last two are
             ' kept. A zero sum gives "00" and a result of 0.
-            Dim temp = Strings.Right(sum.ToString("X2"), 2)
-            result = Convert.ToByte(temp, 16)
+            result = Convert.ToByte(Strings.Right(sum.ToString("X2"), 2), 16)
         Catch ex As Exception
 
             Debugger.Break()
